@@ -233,12 +233,12 @@ Partial Public Class Form1
 
                                 Me.lstviewcrypto.Items.Add(listitemcryptodisplay)
 
-                            ElseIf objXmlTextRdr.Name = "smtp" Then
+                            ElseIf objXmlTextRdr.Name = "SMTP" Then
                                 objXmlTextRdr.Read()
 
                                 SMTP = objXmlTextRdr.Value
 
-                            ElseIf objXmlTextRdr.Name = "ontop" Then
+                            ElseIf objXmlTextRdr.Name = "OnTop" Then
                                 objXmlTextRdr.Read()
 
                                 OnTop = objXmlTextRdr.Value
@@ -662,7 +662,7 @@ Partial Public Class Form1
                 IO.File.Delete(SelectedPath)
             End If
             'THIS IS OUR FUNCTION CALL
-            Backup.a(SelectedPath)
+            Backup.Backup(SelectedPath)
             MsgBox("Backup Created Successfully!", MsgBoxStyle.OkOnly, "Backup Created")
         End If
 

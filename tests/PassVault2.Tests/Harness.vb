@@ -1,0 +1,103 @@
+Imports System.Diagnostics
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Answers the program's message boxes (under Mono each is a Form in Application.OpenForms)
+' and keeps their texts, so that a test can assert on them.
+Public Class Dialogs
+    Implements IDisposable
+    Public ReadOnly Seen As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of String)
+    Private WithEvents Watch As New Timer With {.Interval = 40}
+
+    Public Sub New(ParamArray answers As String())
+        For Each a As String In answers
+            Me.Answers.Enqueue(a)
+        Next
+        Watch.Start()
+    End Sub
+
+    Public ReadOnly Property Texts As String
+        Get
+            Return String.Join(" | ", Seen)
+        End Get
+    End Property
+
+    Private Sub Watch_Tick(sender As Object, e As EventArgs) Handles Watch.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
+            Seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+            Dim buttons = CType(f.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
+            Dim wanted As String = If(Answers.Count > 0, Answers.Dequeue(), "OK")
+            Dim pick As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = wanted)
+            If pick Is Nothing Then pick = buttons.Last()
+            pick.PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Watch.Stop()
+    End Sub
+End Class
+
+Public Module Ui
+    ' Runs a form's own event handler, as the control it Handles would
+    Public Sub Fire(target As Object, handler As String, Optional args As EventArgs = Nothing)
+        target.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, {Nothing, If(args, EventArgs.Empty)})
+    End Sub
+
+    ' Raises a control's Click as a user's click would, also on a form that isn't shown
+    Public Sub Press(control As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    Public Function Field(Of T)(target As Object, name As String) As T
+        Return CType(target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target), T)
+    End Function
+
+    Public Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
+    End Function
+
+    Public Sub CloseAll()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+    End Sub
+
+    Public Function TempDir() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "elvalin-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+End Module
+
+' Starts the Elvalin service stand-in on a free port with its own accounts, and points the
+' program's requests at it through ELVALIN_SERVICE.
+Public Class Service
+    Implements IDisposable
+    Private ReadOnly Proc As Process
+
+    Public Sub New(Optional version As String = "1.0.0.0", Optional accounts As String = "alice alice123 alice@mail.test" & vbLf & "bob bob12345 bob@mail.test" & vbLf & "carol carol123 carol@mail.test reset")
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Dim file As String = IO.Path.Combine(TempDir(), "accounts.txt")
+        IO.File.WriteAllText(file, accounts)
+        Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Service).Assembly.Location), "ElvalinService.exe")
+        Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & file & """ " & version) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Proc.StandardOutput.ReadLine()
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:" & port)
+        Module1.strDirectory = TempDir()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+        Proc.Kill()
+        Proc.WaitForExit()
+    End Sub
+End Class
