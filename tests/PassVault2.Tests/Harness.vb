@@ -68,6 +68,37 @@ Public Module Ui
         Next
     End Sub
 
+    ' What a new start of the program has: no one signed in, a new RSA key pair
+    Public Sub NewSession()
+        CloseAll()
+        Module1.LoggedIN = 0 : Module1.privateKey = Nothing : Module1.publicKey = Nothing
+        Module1.RSA = New System.Security.Cryptography.RSACryptoServiceProvider()
+        Module1.IdentityIDs = Nothing : Module1.CryptogramIDs = Nothing
+        Module1.SMTP = 0 : Module1.OnTop = 0 : Module1.UnlockDefy = 0 : Module1.UnlockDisplay = 0
+        Module1.Edit = False : Module1.lostFoc = 0 : Module1.BackupPrompt = 0 : Module1.toolBtn = 0
+        Module1.NumPals = 0 : Module1.InvitesProcessed = 0 : Module1.ElibPal = Nothing : Module1.IdleTime = 0
+    End Sub
+
+    ' Signs in through the login window the way a user does; the key creates, unlocks or resets
+    ' the Security Key as the service asks. Returns the main window that opens.
+    Public Function SignIn(user As String, password As String, key As String) As Form1
+        NewSession()
+        Dim login As New Form2()
+        Using New Dialogs()
+            login.txtElibUser.Text = user
+            login.txtElibPass.Text = password
+            Press(login.cmdOK)
+            If Module1.LoggedIN = 2 Then
+                login.txtElibUser.Text = key
+                login.txtElibPass.Text = key
+            Else
+                login.txtVaultPass.Text = key
+            End If
+            Press(login.cmdOK)
+        End Using
+        Return OpenForm(Of Form1)()
+    End Function
+
     Public Function TempDir() As String
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "elvalin-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
@@ -88,7 +119,7 @@ Public Class Service
         probe.Stop()
         Dim file As String = IO.Path.Combine(TempDir(), "accounts.txt")
         IO.File.WriteAllText(file, accounts)
-        Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Service).Assembly.Location), "ElvalinService.exe")
+        Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Service).Assembly.CodeBase).LocalPath), "ElvalinService.exe")
         Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & file & """ " & version) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Proc.StandardOutput.ReadLine()
         Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:" & port)
@@ -97,7 +128,7 @@ Public Class Service
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()
-        Proc.Kill()
+        If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
     End Sub
 End Class
