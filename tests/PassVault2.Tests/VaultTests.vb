@@ -1,0 +1,209 @@
+' The Vault tool of Form1 with Form3 and Form13, local backups through Form1 and Form2
+Public Class VaultTests
+    Implements IDisposable
+
+    Private ReadOnly Svc As New Service()
+    Private Main As Form1 = SignIn("alice", "alice123", "vault key")
+
+    ' Add... on the Vault tab, then the Form3 fields as a user fills them in
+    Private Function AddIdentity(descr As String, user As String, pass As String, url As String, Optional verify As String = Nothing) As Dialogs
+        Dim d As New Dialogs()
+        Press(Main.cmdAdd)
+        Dim add As Form3 = OpenForm(Of Form3)()
+        add.txtDesc.Text = descr
+        add.txtUser.Text = user
+        add.txtPass.Text = pass
+        add.txtPassVerify.Text = If(verify, pass)
+        add.txtWebsite.Text = url
+        Press(add.cmdAdd)
+        d.Dispose()
+        If Not add.IsDisposed Then add.Dispose()
+        Fire(Main, "Form1_Activated")
+        Return d
+    End Function
+
+    Private Sub SelectIdentity(descr As String)
+        Main.cmbusernames.SelectedItem = descr
+        Fire(Main, "cmbusernames_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+    End Sub
+
+    ' Asks for the Security Key in Form13, as Edit, Remove and the tray's Open do
+    Private Function EnterKey(key As String) As Dialogs
+        Dim d As New Dialogs()
+        Dim unlock As Form13 = OpenForm(Of Form13)()
+        unlock.txtVaultPass.Text = key
+        Press(unlock.cmdOK)
+        d.Dispose()
+        Return d
+    End Function
+
+    <Fact>
+    Public Sub SelectingAnIdentityShowsItsUsernameAndPassword()
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "https://mail.test")
+        AddIdentity("Bank", "alice.b", "s3cret99", "")
+        Assert.Equal({"Mail", "Bank"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+
+        SelectIdentity("Mail")
+        Assert.Equal("alice.m", Main.txtUser.Text)
+        Assert.Equal("p4ssw0rd", Main.txtPassword.Text)
+        Assert.Equal("*"c, Main.txtPassword.PasswordChar)
+        Assert.True(Main.cmdWebsite.Visible)
+        Main.chkHide.Checked = False
+        Assert.Equal(ChrW(0), Main.txtPassword.PasswordChar)
+        Press(Main.cmdClipboard)
+        Assert.Equal("p4ssw0rd", Clipboard.GetText())
+
+        SelectIdentity("Bank")
+        Assert.Equal("alice.b", Main.txtUser.Text)
+        Assert.False(Main.cmdWebsite.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub AddingAnIdentityKeepsTheFormsRules()
+        Assert.Contains("at least two characters", AddIdentity("M", "u", "pass1", "").Texts)
+        Assert.Contains("Invalid URL", AddIdentity("Mail", "u", "pass1", "mail.test").Texts)
+        Assert.Contains("Your passwords do not match", AddIdentity("Mail", "u", "pass1", "", "pass2").Texts)
+        Assert.Contains("You must enter a Username!", AddIdentity("Mail", "", "pass1", "").Texts)
+        Assert.Empty(Main.cmbusernames.Items)
+
+        Assert.Empty(AddIdentity("Mail", "u", "pass1", "www.mail.test").Texts)
+        Assert.Contains("An identity already exists with this Description", AddIdentity("Mail", "v", "pass2", "").Texts)
+        Assert.Equal({"Mail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+
+        Press(Main.cmdAdd)
+        Dim add As Form3 = OpenForm(Of Form3)()
+        add.cmbRand.SelectedItem = "12"
+        Press(add.cmdRandom)
+        Assert.Equal(12, add.txtPass.Text.Length)
+        Assert.Equal(add.txtPass.Text, add.txtPassVerify.Text)
+    End Sub
+
+    <Fact>
+    Public Sub EditingAnIdentityAsksForTheKeyAndSavesIt()
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "")
+        SelectIdentity("Mail")
+        Press(Main.cmdEdit)
+        Assert.Contains("Invalid Elvalin Security Key", EnterKey("wrong key").Texts)
+        Assert.Null(OpenForm(Of Form3)())
+        EnterKey("vault key")
+
+        Dim edit As Form3 = OpenForm(Of Form3)()
+        Assert.Equal("alice.m", edit.txtUser.Text)
+        Assert.Equal("p4ssw0rd", edit.txtPass.Text)
+        Assert.Equal("Save", edit.cmdAdd.Text)
+        edit.txtDesc.Text = "Webmail"
+        edit.txtUser.Text = "alice.w"
+        Using New Dialogs()
+            Press(edit.cmdAdd)
+        End Using
+        Fire(Main, "Form1_Activated")
+        Assert.Equal({"Webmail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+        SelectIdentity("Webmail")
+        Assert.Equal("alice.w", Main.txtUser.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingAnIdentityAsksForTheKey()
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "")
+        AddIdentity("Bank", "alice.b", "s3cret99", "")
+        Using d As New Dialogs()
+            Press(Main.cmdDelete)
+            Assert.Contains("You must Select an Identity to Remove", d.Texts)
+        End Using
+        SelectIdentity("Mail")
+        Press(Main.cmdDelete)
+        EnterKey("vault key")
+        Fire(Main, "Form1_Activated")
+        Assert.Equal({"Bank"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+    End Sub
+
+    ' File -> Create Local Backup..., then the login window's File -> Open Local Backup
+    Private Function MakeBackup() As String
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "https://mail.test")
+        AddIdentity("Bank", "alice.b", "s3cret99", "")
+        Dim file As String = IO.Path.Combine(TempDir(), "vault.bak")
+        Using d As New Dialogs(file)
+            Main.MenuItem6.PerformClick()
+            Assert.Contains("Backup Created Successfully!", d.Texts)
+        End Using
+        Return file
+    End Function
+
+    Private Function OpenBackup(file As String, key As String) As Dialogs
+        NewSession()
+        Dim login As New Form2()
+        Dim d As New Dialogs(file)
+        login.MnuLback.PerformClick()
+        login.txtVaultPass.Text = key
+        Press(login.cmdOK)
+        d.Dispose()
+        Return d
+    End Function
+
+    <Fact>
+    Public Sub ALocalBackupHoldsEveryIdentityEncrypted()
+        Dim file As String = MakeBackup()
+        Dim text As String = IO.File.ReadAllText(file)
+        Assert.Equal(2, text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+        Assert.DoesNotContain("alice.m", text)
+        Assert.DoesNotContain("p4ssw0rd", text)
+    End Sub
+
+    <Fact>
+    Public Sub ALocalBackupOpensTheOfflineVaultWithTheKey()
+        Dim file As String = MakeBackup()
+        Assert.Empty(OpenBackup(file, "vault key").Texts)
+        Assert.Equal(3, Module1.LoggedIN)
+        Assert.True(IO.File.Exists(IO.Path.Combine(Module1.strDirectory, "Data", "2.dfy")))
+        Main = OpenForm(Of Form1)()
+        Assert.Equal({"Mail", "Bank"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+        Assert.False(Main.cmdAdd.Enabled)
+        SelectIdentity("Mail")
+        Assert.Equal("alice.m", Main.txtUser.Text)
+        Assert.Equal("p4ssw0rd", Main.txtPassword.Text)
+        Assert.Equal("https://mail.test", Module1.strGWebsite)
+        Assert.True(Main.cmdWebsite.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ALocalBackupRefusesAWrongKey()
+        Dim file As String = MakeBackup()
+        Assert.Contains("Incorrect Elvalin Security Key for your Backup File", OpenBackup(file, "other key").Texts)
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarAndJumpToShowTheirTabs()
+        Dim tabs = Function() String.Join(",", Main.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(t) t.Name))
+        Dim toolbar = Sub(i As Integer) Fire(Main, "ToolBar_ButtonClick", New ToolBarButtonClickEventArgs(Field(Of ToolBar)(Main, "_ToolBar").Buttons(i)))
+        toolbar(1)
+        Assert.Equal("tabFileEncryption,tabFileDecryption", tabs())
+        toolbar(2)
+        Assert.Equal("tabEmailEncrypt,tabEmailDecrypt", tabs())
+        toolbar(3)
+        Assert.Equal("tabRSS,tabSendCrypto", tabs())
+        toolbar(4)
+        Assert.Equal("tabPals", tabs())
+        toolbar(0)
+        Assert.Equal("tabVault", tabs())
+
+        Main.MenuItem15.PerformClick()
+        Assert.Equal("tabFileEncryption,tabFileDecryption", tabs())
+        Main.MenuItem16.PerformClick()
+        Assert.Equal("tabEmailEncrypt,tabEmailDecrypt", tabs())
+        Main.MenuItem19.PerformClick()
+        Assert.Equal("tabRSS,tabSendCrypto", tabs())
+        Main.MenuItem20.PerformClick()
+        Assert.Equal("tabPals", tabs())
+        Main.MenuItem14.PerformClick()
+        Assert.Equal("tabVault", tabs())
+
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "")
+        Main.cmbusernames.Items.Clear()
+        Main.MenuItem17.PerformClick()
+        Assert.Equal({"Mail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Svc.Dispose()
+    End Sub
+End Class
