@@ -88,9 +88,11 @@ Public Module Ui
 
     ' Signs in through the login window the way a user does; the key creates, unlocks or resets
     ' the Security Key as the service asks. Returns the main window that opens.
+    Public Login As Form2
+
     Public Function SignIn(user As String, password As String, key As String) As Form1
         NewSession()
-        Dim login As New Form2()
+        Login = New Form2()
         Using New Dialogs()
             login.txtElibUser.Text = user
             login.txtElibPass.Text = password
@@ -135,6 +137,40 @@ Public Class Service
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()
+        If Not Proc.HasExited Then Proc.Kill()
+        Proc.WaitForExit()
+    End Sub
+End Class
+
+' Python's own smtpd module as the mail server, on 127.0.0.1:25; keeps what it prints
+Public Class SmtpServer
+    Implements IDisposable
+    Private ReadOnly Proc As Process
+    Private ReadOnly Output As New Text.StringBuilder()
+
+    Public Sub New()
+        Proc = Process.Start(New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:25") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        AddHandler Proc.OutputDataReceived, Sub(s, e)
+                                                 SyncLock Output
+                                                     Output.AppendLine(e.Data)
+                                                 End SyncLock
+                                             End Sub
+        Proc.BeginOutputReadLine()
+        Threading.Thread.Sleep(1500)
+    End Sub
+
+    ' What the server has printed once a line holding the text arrives
+    Public Function Received(text As String) As String
+        For i As Integer = 1 To 100
+            SyncLock Output
+                If Output.ToString().Contains(text) Then Return Output.ToString()
+            End SyncLock
+            Threading.Thread.Sleep(100)
+        Next
+        Return Output.ToString()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
     End Sub
