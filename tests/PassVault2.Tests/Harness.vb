@@ -108,6 +108,23 @@ Public Module Ui
         Return OpenForm(Of Form1)()
     End Function
 
+    ' alice invites bob, and bob accepts at his next sign-in; returns bob's main window
+    Public Function MakePals() As Form1
+        SignIn("bob", "bob12345", "bob key")
+        Dim main As Form1 = SignIn("alice", "alice123", "alice key")
+        Using New Dialogs()
+            Press(main.cmdAddBuddy)
+            OpenForm(Of Form6)().txtBuddy.Text = "bob"
+            Press(OpenForm(Of Form6)().cmdAdd)
+        End Using
+        main = SignIn("bob", "bob12345", "bob key")
+        Using New Dialogs()
+            Press(OpenForm(Of Form8)().cmdAccept)
+        End Using
+        Fire(main, "Form1_Activated")
+        Return main
+    End Function
+
     Public Function TempDir() As String
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "elvalin-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

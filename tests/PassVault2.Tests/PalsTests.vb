@@ -30,16 +30,6 @@ Public Class PalsTests
         Return Main.lstManageCPals.Items.Cast(Of String)().ToArray()
     End Function
 
-    ' alice invites bob, and bob accepts at his next sign-in
-    Private Sub MakePals()
-        SignIn("bob", "bob12345", "bob key")
-        Main = SignIn("alice", "alice123", "alice key")
-        Invite("bob")
-        Main = SignIn("bob", "bob12345", "bob key")
-        Answer(True)
-        Fire(Main, "Form1_Activated")
-    End Sub
-
     Private Function SendGram(text As String) As String
         Using d As New Dialogs()
             Main.cmbCryptoGPal.SelectedItem = "bob"
@@ -61,7 +51,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub AcceptingAnInvitationMakesBothPals()
-        MakePals()
+        Main = MakePals()
         Assert.Equal({"alice"}, Pals())
         Main = SignIn("alice", "alice123", "alice key")
         Assert.Equal({"bob"}, Pals())
@@ -87,7 +77,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub RemovingACryptoPalAsksForTheKey()
-        MakePals()
+        Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         Using d As New Dialogs()
             Press(Main.cmdRemoveBuddy)
@@ -110,7 +100,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub ViewProfileNeedsAPalAndThenAnInternetConnection()
-        MakePals()
+        Main = MakePals()
         Using d As New Dialogs()
             Press(Main.cmdViewProfile)
             Assert.Equal("Select a CryptoPal to view their Profile.", d.Texts)
@@ -123,7 +113,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub ACryptoGramIsSentAndDecryptedByThePal()
-        MakePals()
+        Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         Using d As New Dialogs()
             Press(Main.cmdSendCryptoG)
@@ -145,7 +135,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub AFullCryptoBoxRefusesMore()
-        MakePals()
+        Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         For i As Integer = 1 To 25
             Assert.Equal("Your CryptoGram was sent to bob.", SendGram("message " & i))
@@ -155,7 +145,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub CheckedCryptoGramsAreDeleted()
-        MakePals()
+        Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         SendGram("first")
         SendGram("second")
@@ -172,7 +162,7 @@ Public Class PalsTests
 
     <Fact>
     Public Sub AnEncryptedEmailOpensForThePal()
-        MakePals()
+        Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         Main.cmbCryptoPals.SelectedItem = "bob"
         Main.txtEmail.Text = "Dear Bob," & vbCrLf & "the code is 4711."

@@ -48,17 +48,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub ResettingTheEmailKeysDeletesTheCryptoGrams()
-        SignIn("bob", "bob12345", "bob key")
-        Main = SignIn("alice", "alice123", "alice key")
-        Press(Main.cmdAddBuddy)
-        OpenForm(Of Form6)().txtBuddy.Text = "bob"
-        Using New Dialogs()
-            Press(OpenForm(Of Form6)().cmdAdd)
-        End Using
-        Main = SignIn("bob", "bob12345", "bob key")
-        Using New Dialogs()
-            Press(OpenForm(Of Form8)().cmdAccept)
-        End Using
+        MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         Using New Dialogs()
             Main.cmbCryptoGPal.SelectedItem = "bob"
@@ -118,17 +108,7 @@ Public Class SettingsTests
             Press(Main.cmdSendEmail)
             Assert.Equal("You have no encrypted message to send.", d.Texts)
         End Using
-        SignIn("bob", "bob12345", "bob key")
-        Main = SignIn("alice", "alice123", "alice key")
-        Press(Main.cmdAddBuddy)
-        OpenForm(Of Form6)().txtBuddy.Text = "bob"
-        Using New Dialogs()
-            Press(OpenForm(Of Form6)().cmdAdd)
-        End Using
-        Main = SignIn("bob", "bob12345", "bob key")
-        Using New Dialogs()
-            Press(OpenForm(Of Form8)().cmdAccept)
-        End Using
+        MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         ConfigureEmail("127.0.0.1", "alice@mail.test")
         Fire(Main, "Form1_Activated")
