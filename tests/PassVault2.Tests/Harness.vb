@@ -125,6 +125,27 @@ Public Module Ui
         Return main
     End Function
 
+    ' Gives the Security Key to the Form13 that Edit, Remove, Reset Keys and the tray's Open show
+    Public Function EnterKey(key As String) As Dialogs
+        Dim d As New Dialogs()
+        Dim unlock As Form13 = OpenForm(Of Form13)()
+        unlock.txtVaultPass.Text = key
+        Press(unlock.cmdOK)
+        d.Dispose()
+        Return d
+    End Function
+
+    ' Cgram tool: choose bob, type, Encrypt, Send
+    Public Function SendGram(main As Form1, text As String) As String
+        Using d As New Dialogs()
+            main.cmbCryptoGPal.SelectedItem = "bob"
+            main.txtCryptoG.Text = text
+            Press(main.cmdCryptoGEnc)
+            Press(main.cmdSendCryptoG)
+            Return d.Texts
+        End Using
+    End Function
+
     Public Function TempDir() As String
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "elvalin-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

@@ -30,16 +30,6 @@ Public Class PalsTests
         Return Main.lstManageCPals.Items.Cast(Of String)().ToArray()
     End Function
 
-    Private Function SendGram(text As String) As String
-        Using d As New Dialogs()
-            Main.cmbCryptoGPal.SelectedItem = "bob"
-            Main.txtCryptoG.Text = text
-            Press(Main.cmdCryptoGEnc)
-            Press(Main.cmdSendCryptoG)
-            Return d.Texts
-        End Using
-    End Function
-
     <Fact>
     Public Sub AddingACryptoPalSendsAnInvitation()
         Main = SignIn("alice", "alice123", "alice key")
@@ -86,12 +76,7 @@ Public Class PalsTests
         Main.lstManageCPals.SelectedItem = "bob"
         Fire(Main, "lstManageCPals_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Press(Main.cmdRemoveBuddy)
-        Using d As New Dialogs()
-            Dim unlock As Form13 = OpenForm(Of Form13)()
-            unlock.txtVaultPass.Text = "alice key"
-            Press(unlock.cmdOK)
-            Assert.Equal("bob has been removed from your CryptoPals.", d.Texts)
-        End Using
+        Assert.Equal("bob has been removed from your CryptoPals.", EnterKey("alice key").Texts)
         Main = SignIn("alice", "alice123", "alice key")
         Assert.Empty(Pals())
         Main = SignIn("bob", "bob12345", "bob key")
@@ -119,7 +104,7 @@ Public Class PalsTests
             Press(Main.cmdSendCryptoG)
             Assert.Equal("You have no message to send", d.Texts)
         End Using
-        Assert.Equal("Your CryptoGram was sent to bob.", SendGram("Meet me at noon. Ünïcödé too."))
+        Assert.Equal("Your CryptoGram was sent to bob.", SendGram(Main, "Meet me at noon. Ünïcödé too."))
 
         Main = SignIn("bob", "bob12345", "bob key")
         Assert.Equal(1, Main.lstviewcrypto.Items.Count)
@@ -138,17 +123,17 @@ Public Class PalsTests
         Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
         For i As Integer = 1 To 25
-            Assert.Equal("Your CryptoGram was sent to bob.", SendGram("message " & i))
+            Assert.Equal("Your CryptoGram was sent to bob.", SendGram(Main, "message " & i))
         Next
-        Assert.Equal("bob's CryptoBox is full. Try again later.", SendGram("one too many"))
+        Assert.Equal("bob's CryptoBox is full. Try again later.", SendGram(Main, "one too many"))
     End Sub
 
     <Fact>
     Public Sub CheckedCryptoGramsAreDeleted()
         Main = MakePals()
         Main = SignIn("alice", "alice123", "alice key")
-        SendGram("first")
-        SendGram("second")
+        SendGram(Main, "first")
+        SendGram(Main, "second")
         Main = SignIn("bob", "bob12345", "bob key")
         Assert.Equal(2, Main.lstviewcrypto.Items.Count)
         Main.lstviewcrypto.Items(0).Checked = True

@@ -50,23 +50,15 @@ Public Class SettingsTests
     Public Sub ResettingTheEmailKeysDeletesTheCryptoGrams()
         MakePals()
         Main = SignIn("alice", "alice123", "alice key")
-        Using New Dialogs()
-            Main.cmbCryptoGPal.SelectedItem = "bob"
-            Main.txtCryptoG.Text = "hello"
-            Press(Main.cmdCryptoGEnc)
-            Press(Main.cmdSendCryptoG)
-        End Using
+        SendGram(Main, "hello")
         Main = SignIn("bob", "bob12345", "bob key")
         Assert.Equal(1, Main.lstviewcrypto.Items.Count)
         Dim oldKey As String = Module1.privateKey
 
-        Using d As New Dialogs("Yes")
+        Using New Dialogs("Yes")
             Main.mnuResetKeys.PerformClick()
-            Dim unlock As Form13 = OpenForm(Of Form13)()
-            unlock.txtVaultPass.Text = "bob key"
-            Press(unlock.cmdOK)
-            Assert.EndsWith("You have successfully reset your Email/CryptoGram Encryption Keys.", d.Texts)
         End Using
+        Assert.Equal("You have successfully reset your Email/CryptoGram Encryption Keys.", EnterKey("bob key").Texts)
         Main = SignIn("bob", "bob12345", "bob key")
         Assert.Equal(0, Main.lstviewcrypto.Items.Count)
         Assert.NotEqual(oldKey, Module1.privateKey)
@@ -151,14 +143,10 @@ Public Class SettingsTests
     End Sub
 
     Private Function Unlock(key As String) As String
-        Using d As New Dialogs()
-            Login.mnuOpenDefy.PerformClick()
-            Dim form As Form13 = OpenForm(Of Form13)()
-            form.txtVaultPass.Text = key
-            Press(form.cmdOK)
-            If Not form.IsDisposed Then form.Close()
-            Return d.Texts
-        End Using
+        Login.mnuOpenDefy.PerformClick()
+        Dim texts As String = EnterKey(key).Texts
+        If OpenForm(Of Form13)() IsNot Nothing Then OpenForm(Of Form13)().Close()
+        Return texts
     End Function
 
     <Fact>

@@ -27,16 +27,6 @@ Public Class VaultTests
         Fire(Main, "cmbusernames_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
 
-    ' Asks for the Security Key in Form13, as Edit, Remove and the tray's Open do
-    Private Function EnterKey(key As String) As Dialogs
-        Dim d As New Dialogs()
-        Dim unlock As Form13 = OpenForm(Of Form13)()
-        unlock.txtVaultPass.Text = key
-        Press(unlock.cmdOK)
-        d.Dispose()
-        Return d
-    End Function
-
     <Fact>
     Public Sub SelectingAnIdentityShowsItsUsernameAndPassword()
         AddIdentity("Mail", "alice.m", "p4ssw0rd", "https://mail.test")
