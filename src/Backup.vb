@@ -16,6 +16,7 @@ Module Backup
                     Dim pass As String = ""
                     Dim uurl As String = ""
                     Dim descr As String = ""
+                    Dim status As String = ""
 
                     Dim psHTTP As New MSXML2.XMLHTTP
                     psHTTP.open("POST", "https://elvalin.example/elvalin.php?", False)
@@ -40,13 +41,19 @@ Module Backup
                                 Case "descr"
                                     response.Read()
                                     descr = response.Value
+                                Case "status"
+                                    response.Read()
+                                    status = response.Value
                             End Select
                         End If
                     End While
                     response.Close()
 
-                    WriteLine(intFile, Convert.ToBase64String(TripleDes.Encrypt(pass)), Convert.ToBase64String(TripleDes.Encrypt(uname)), _
-                              Convert.ToBase64String(TripleDes.Encrypt(uurl)), Convert.ToBase64String(TripleDes.Encrypt(descr)))
+                    'An identity that the service no longer has (status F) is left out
+                    If status = "S" Then
+                        WriteLine(intFile, Convert.ToBase64String(TripleDes.Encrypt(pass)), Convert.ToBase64String(TripleDes.Encrypt(uname)), _
+                                  Convert.ToBase64String(TripleDes.Encrypt(uurl)), Convert.ToBase64String(TripleDes.Encrypt(descr)))
+                    End If
                 Next
             End If
         Finally

@@ -206,8 +206,9 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        ' Edit and GBLintIndex are set before Form13 is created and shown.
+        ' Edit, UnlockDefy and GBLintIndex are set before Form13 is created and shown.
         Edit = True
+        UnlockDefy = 0
         GBLintIndex = cmbusernames.SelectedIndex.ToString
 
         Dim frminst As New Form13

@@ -679,8 +679,8 @@ lblInvalidVaultPass:
                 End If
             End If
             If LoggedIN = 3 Then
-                Kill(strDirectory & "\data\*.dfy")
-                Directory.Delete(strDirectory & "\data\")
+                Kill(strDirectory & "\Data\*.dfy")
+                Directory.Delete(strDirectory & "\Data\")
                 End
             Else
                 NotifyIcon.Visible = False

@@ -6,8 +6,8 @@ Public Class SettingsTests
     Private Main As Form1
 
     Public Sub New()
-        ' The service reports the version that the running program has
-        Svc = New Service(Application.ProductVersion)
+        ' The service reports 1.0.0.0, the program's own version
+        Svc = New Service("1.0.0.0")
         Main = SignIn("alice", "alice123", "alice key")
     End Sub
 
@@ -131,7 +131,7 @@ Public Class SettingsTests
             Main.mnuUpdates.PerformClick()
             Assert.Equal("There are no available updates", d.Texts)
         End Using
-        Using other As New Service("9.9.9.9")
+        Using other As New Service("2.0.0.0")
             Main = SignIn("alice", "alice123", "alice key")
             Using d As New Dialogs("Yes")
                 Main.mnuUpdates.PerformClick()

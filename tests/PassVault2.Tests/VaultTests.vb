@@ -107,6 +107,30 @@ Public Class VaultTests
         Assert.Equal({"Bank"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
     End Sub
 
+    <Fact>
+    Public Sub EditAfterACancelledRemoveAndABackupOfTheEmptiedVault()
+        AddIdentity("Mail", "alice.m", "p4ssw0rd", "")
+        SelectIdentity("Mail")
+        Press(Main.cmdDelete)
+        Press(OpenForm(Of Form13)().cmdCancel)
+        Press(Main.cmdEdit)
+        EnterKey("vault key")
+        Assert.Equal("alice.m", OpenForm(Of Form3)().txtUser.Text)
+        OpenForm(Of Form3)().Dispose()
+        Fire(Main, "Form1_Activated")
+        Assert.Equal({"Mail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
+
+        Press(Main.cmdDelete)
+        EnterKey("vault key")
+        Fire(Main, "Form1_Activated")
+        Dim file As String = IO.Path.Combine(TempDir(), "empty.bak")
+        Using New Dialogs(file)
+            Main.MenuItem6.PerformClick()
+        End Using
+        OpenBackup(file, "vault key")
+        Assert.Empty(OpenForm(Of Form1)().cmbusernames.Items)
+    End Sub
+
     ' File -> Create Local Backup..., then the login window's File -> Open Local Backup
     Private Function MakeBackup() As String
         AddIdentity("Mail", "alice.m", "p4ssw0rd", "https://mail.test")
