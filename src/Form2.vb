@@ -443,6 +443,9 @@ lblInvalidVaultPass:
         Me.ContextMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOpenDefy, Me.mnuExit})
         mnuOpenDefy.Index = 0
         mnuExit.Index = 1
+        'Under Mono the two items keep the hidden state of MenuItem2
+        mnuOpenDefy.Visible = True
+        mnuExit.Visible = True
         'Associate the ContextMenu with the SysTray Icon
         NotifyIcon.ContextMenu = Me.ContextMenu
         systrayform = Me
@@ -789,6 +792,10 @@ lblInvalidVaultPass:
     End Sub
 
     Private Sub Form2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        'Once per exit: Mono's Application.Exit closes this form again, and Mono's NotifyIcon
+        'does not join components, so it is disposed here
+        RemoveHandler MyBase.Closing, AddressOf Form2_Closing
+        NotifyIcon.Dispose()
         Application.Exit()
     End Sub
 End Class

@@ -90,9 +90,10 @@ Public Module Ui
     ' the Security Key as the service asks. Returns the main window that opens.
     Public Login As Form2
 
-    Public Function SignIn(user As String, password As String, key As String) As Form1
+    Public Function SignIn(user As String, password As String, key As String, Optional shown As Boolean = False) As Form1
         NewSession()
         Login = New Form2()
+        If shown Then Start(Login)
         Using New Dialogs()
             login.txtElibUser.Text = user
             login.txtElibPass.Text = password
@@ -107,6 +108,17 @@ Public Module Ui
         End Using
         Return OpenForm(Of Form1)()
     End Function
+
+    ' Shows the login window as the program's start does. Form2_Load looks for Interop.MSXML2.dll
+    ' beside the program, here the test runner, and points strDirectory there.
+    Public Sub Start(login As Form2)
+        Dim dll As String = IO.Path.Combine(Application.StartupPath, "Interop.MSXML2.dll")
+        Dim data As String = Module1.strDirectory
+        IO.File.Copy(GetType(MSXML2.XMLHTTP).Assembly.Location, dll, True)
+        login.Show()
+        IO.File.Delete(dll)
+        Module1.strDirectory = data
+    End Sub
 
     ' alice invites bob, and bob accepts at his next sign-in; returns bob's main window
     Public Function MakePals() As Form1

@@ -161,7 +161,15 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheTrayMenuOffersOpenAndExit()
+        Start(New Form2())
+        Dim tray = OpenForm(Of Form2)().NotifyIcon.ContextMenu.MenuItems.Cast(Of MenuItem)()
+        Assert.Equal({"Open Elvalin", "Exit"}, tray.Where(Function(m) m.Visible).Select(Function(m) m.Text).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub FiveWrongKeysCloseTheProgram()
+        Main = SignIn("alice", "alice123", "alice key", True)
         Main.MenuItem3.PerformClick()
         Using d As New Dialogs()
             Login.mnuOpenDefy.PerformClick()
@@ -172,6 +180,7 @@ Public Class SettingsTests
             Next
             Assert.EndsWith("You have entered the wrong Key too many times in a row. Elvalin will now close.", d.Texts)
         End Using
+        Assert.True(Login.IsDisposed)
     End Sub
 
     <Fact>

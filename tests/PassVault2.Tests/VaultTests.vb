@@ -217,6 +217,26 @@ Public Class VaultTests
         Assert.Equal({"Mail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
     End Sub
 
+    ' Each tool's buttons on each of its tabs lie inside the main window that Form1_Load sizes
+    <Fact>
+    Public Sub EveryToolShowsItsButtonsInsideTheMainWindow()
+        Dim window As Drawing.Rectangle = Main.RectangleToScreen(Main.ClientRectangle)
+        Dim outside As New List(Of String)
+        For Each tool As ToolBarButton In Field(Of ToolBar)(Main, "_ToolBar").Buttons
+            Fire(Main, "ToolBar_ButtonClick", New ToolBarButtonClickEventArgs(tool))
+            For Each page As TabPage In Main.TabControl1.TabPages
+                Main.TabControl1.SelectedTab = page
+                Application.DoEvents()
+                outside.AddRange(Buttons(page).Where(Function(b) b.Visible AndAlso Not window.Contains(b.RectangleToScreen(b.ClientRectangle))).Select(Function(b) b.Name))
+            Next
+        Next
+        Assert.Empty(outside)
+    End Sub
+
+    Private Function Buttons(parent As Control) As IEnumerable(Of Button)
+        Return parent.Controls.OfType(Of Button)().Concat(parent.Controls.Cast(Of Control)().SelectMany(Function(c) Buttons(c)))
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Svc.Dispose()
     End Sub
