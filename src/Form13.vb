@@ -179,6 +179,8 @@ Public Class Form13
                 Application.Exit()
             End If
         Catch
+            'Closed by Form1_Load: under Mono Show then throws, and a message box here would take the quit
+            If IsDisposed Then Exit Sub
             MsgBox("Could Not Establish Connection. Try Again.", MsgBoxStyle.Information, "No Connection")
         End Try
 

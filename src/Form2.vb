@@ -400,6 +400,8 @@ lblInvalidVaultPass:
                 End If
             End If
         Catch
+            'Closed by Form1_Load: under Mono Show then throws, and a message box here would take the quit
+            If IsDisposed Then Exit Sub
             Dim response As Integer = 1
             response = MsgBox("We could not establish a connection with Elvalin.example." & vbCrLf & "Would you like to temporarily use a Local Backup File to access your Vault?", MsgBoxStyle.YesNo, "No Connection")
             If response = MsgBoxResult.Yes Then

@@ -120,6 +120,31 @@ Public Module Ui
         Module1.strDirectory = data
     End Sub
 
+    ' Runs the login window's message loop as Form2.Main does, the user's steps taken in it.
+    ' False when the loop still ran after 20 s; a stand-in main form then ends it.
+    Public Function RunsToTheEnd(steps As Action) As Boolean
+        Dim program As New ApplicationContext(Login)
+        Dim ended As Boolean = True
+        Dim user As New Timer With {.Interval = 50}
+        Dim watchdog As New Timer With {.Interval = 20000}
+        AddHandler user.Tick, Sub()
+                                  user.Stop()
+                                  steps()
+                              End Sub
+        AddHandler watchdog.Tick, Sub()
+                                      watchdog.Stop()
+                                      ended = False
+                                      program.MainForm = New Form()
+                                      program.MainForm.Show()
+                                      program.MainForm.Close()
+                                  End Sub
+        user.Start()
+        watchdog.Start()
+        Application.Run(program)
+        watchdog.Stop()
+        Return ended
+    End Function
+
     ' alice invites bob, and bob accepts at his next sign-in; returns bob's main window
     Public Function MakePals() As Form1
         SignIn("bob", "bob12345", "bob key")

@@ -184,6 +184,22 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AnUnlockThatCannotOpenElvalinEndsTheProgram()
+        Main = SignIn("alice", "alice123", "alice key", True)
+        Main.MenuItem3.PerformClick()
+        ' The service can no longer be reached: a closed port on this machine
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Using d As New Dialogs()
+            Assert.True(RunsToTheEnd(Sub()
+                                         Login.mnuOpenDefy.PerformClick()
+                                         OpenForm(Of Form13)().txtVaultPass.Text = "alice key"
+                                         Press(OpenForm(Of Form13)().cmdOK)
+                                     End Sub), "The program went on running after: " & d.Texts)
+            Assert.Equal({"There was an error opening Elvalin. Elvalin will now close."}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheIdleTimerWarnsThenLocks()
         For i As Integer = 1 To 29
             Fire(Main, "IdleTimer_Tick")

@@ -180,9 +180,22 @@ Public Class VaultTests
     End Sub
 
     <Fact>
-    Public Sub ALocalBackupRefusesAWrongKey()
+    Public Sub AWrongKeyForALocalBackupEndsTheProgram()
         Dim file As String = MakeBackup()
-        Assert.Contains("Incorrect Elvalin Security Key for your Backup File", OpenBackup(file, "other key").Texts)
+        NewSession()
+        Login = New Form2()
+        Start(Login)
+        Using d As New Dialogs(file)
+            Assert.True(RunsToTheEnd(Sub()
+                                         Login.MnuLback.PerformClick()
+                                         Login.txtVaultPass.Text = "other key"
+                                         Press(Login.cmdOK)
+                                     End Sub), "The program went on running after: " & d.Texts)
+            Assert.Equal(2, d.Seen.Count)
+            Assert.Equal("There was an error opening Elvalin. Elvalin will now close.", d.Seen(0))
+            Assert.Contains("Incorrect Elvalin Security Key for your Backup File", d.Seen(1))
+        End Using
+        Assert.True(Login.IsDisposed)
     End Sub
 
     <Fact>
