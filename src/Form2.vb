@@ -684,6 +684,8 @@ lblInvalidVaultPass:
                 End If
             End If
             If LoggedIN = 3 Then
+                'End runs no Closing: the icon goes here, or Mono's finalizer takes it at exit
+                NotifyIcon.Dispose()
                 Kill(strDirectory & "\Data\*.dfy")
                 Directory.Delete(strDirectory & "\Data\")
                 End
