@@ -684,7 +684,7 @@ lblInvalidVaultPass:
                 End If
             End If
             If LoggedIN = 3 Then
-                'End runs no Closing: the icon goes here, or Mono's finalizer takes it at exit
+                'End runs no Closing handler, so the icon is disposed here; under Mono its finalizer would hang or fail the exit
                 NotifyIcon.Dispose()
                 Kill(strDirectory & "\Data\*.dfy")
                 Directory.Delete(strDirectory & "\Data\")
