@@ -4,10 +4,11 @@ Public Class AES
 
     Public Shared Sub EncryptData(ByVal inName As String, ByVal outName As String, ByVal Key() As Byte, ByVal IV() As Byte, ByVal Progress As ProgressBar)
 
+        Dim fin, fout As System.IO.FileStream
         Try
             'Create the file streams to handle the input and output files.
-            Dim fin As New System.IO.FileStream(inName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-            Dim fout As New System.IO.FileStream(outName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+            fin = New System.IO.FileStream(inName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            fout = New System.IO.FileStream(outName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
             fout.SetLength(0)
             'Create variables to help with read and write.
             Dim bin(50) As Byte 'temporary hold data
@@ -19,7 +20,7 @@ Public Class AES
             Dim encStream As CryptoStream = New CryptoStream(fout, rijn.CreateEncryptor(Key, IV), CryptoStreamMode.Write)
             'Read from the input file, then encrypt and write to the output file.
             Progress.Maximum = totlen
-            Progress.Step = 100
+            Progress.Step = 50
             Progress.Visible = True
             While rdlen < totlen
                 len = fin.Read(bin, 0, 50) 'Read a chunk of data.
@@ -34,6 +35,10 @@ Public Class AES
             Progress.Value = 0
         Catch ex As Exception
             MsgBox("There was a problem with Encrypting this Data: Please Try Again.", MsgBoxStyle.Exclamation, "Encryption Error")
+            Throw
+        Finally
+            If fin IsNot Nothing Then fin.Close()
+            If fout IsNot Nothing Then fout.Close()
         End Try
 
     End Sub
@@ -41,10 +46,11 @@ Public Class AES
     ''--------------------------------- DECRYPTION SUB -----------------------------------------''
     Public Shared Sub DecryptData(ByVal inName As String, ByVal outName As String, ByVal Key() As Byte, ByVal IV() As Byte, ByVal progress As ProgressBar)
 
+        Dim fin, fout As System.IO.FileStream
         Try
             'Create the file streams to handle the input and output files.
-            Dim fin As New System.IO.FileStream(inName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-            Dim fout As New System.IO.FileStream(outName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+            fin = New System.IO.FileStream(inName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            fout = New System.IO.FileStream(outName, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
             fout.SetLength(0)
             'Create variables to help with read and write.
             Dim bin(100) As Byte '   temporary hold data
@@ -73,6 +79,10 @@ Public Class AES
 
         Catch ex As Exception
             MsgBox("There was a problem with Decrypting this Data: Please Try Again." & Chr(13) & "This could be due to using the wrong cryptography type for Decryption", MsgBoxStyle.Exclamation, "Decryption Error")
+            Throw
+        Finally
+            If fin IsNot Nothing Then fin.Close()
+            If fout IsNot Nothing Then fout.Close()
         End Try
     End Sub
 End Class

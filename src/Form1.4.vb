@@ -391,6 +391,7 @@ Partial Public Class Form1
                     If txtFilePass.TextLength < 1 Then
                         'No encryption password entered
                         MsgBox("Please enter the Password you want to use to Encrypt the File", MsgBoxStyle.OkOnly, "Enter Password")
+                        IdleTimer.Start()
                         Exit Sub
                     Else
                         'Encrypt
@@ -530,7 +531,6 @@ Partial Public Class Form1
                                 prgbarenc.Visible = True
                                 prgbarenc.Step = 10
                                 prgbarenc.Maximum = 100
-                                IO.File.Delete(inputFile)
                                 IO.File.Copy(outputFile, inputFile, True)
                                 prgbarenc.PerformStep()
                                 IO.File.Copy(outputFile, inputFile, True)
@@ -571,6 +571,10 @@ Partial Public Class Form1
             End If
 
         Catch
+            prgbarenc.Visible = False
+            MsgBox("There was a problem encrypting this file. Please Try Again.", MsgBoxStyle.Information, "Error Encrypting")
+            IdleTimer.Start()
+            Cursor.Current = Cursors.Arrow
             Exit Sub
         End Try
 
@@ -654,9 +658,9 @@ Partial Public Class Form1
         'Set to active
         IdleTime = 0
         'Create Backup
-        SaveFileDialog1.ShowDialog() ' Show the dialog.
+        Dim result As DialogResult = SaveFileDialog1.ShowDialog() ' Show the dialog.
 
-        If SaveFileDialog1.FileName.Length > 0 Then
+        If result = DialogResult.OK AndAlso SaveFileDialog1.FileName.Length > 0 Then
             SelectedPath = SaveFileDialog1.FileName
             If IO.File.Exists(SelectedPath) Then
                 IO.File.Delete(SelectedPath)
@@ -680,12 +684,14 @@ Partial Public Class Form1
                 'We don't have the Path
                 prgbardec.Visible = False
                 MsgBox("You must enter the Path of the File you want to Decrypt", MsgBoxStyle.OkOnly, "Enter Valid Path")
+                IdleTimer.Start()
                 Exit Sub
             Else
                 If IO.File.Exists(txtFiletoDecrypt.Text) = False Then
                     'File Doesn't exist, we are screwed
                     prgbardec.Visible = False
                     MsgBox("Invalid File: Make sure that this file exists", MsgBoxStyle.OkOnly, "File Not Found")
+                    IdleTimer.Start()
                     Exit Sub
                 Else
                     'File exists
@@ -697,6 +703,7 @@ Partial Public Class Form1
                         'NOT A VAILD FILE TO DECRYPT
                         prgbardec.Visible = False
                         MsgBox("Not a valid file to Decrypt. The selected file should end with extension .encrypted", MsgBoxStyle.OkOnly, "Invalid File Format")
+                        IdleTimer.Start()
                         Exit Sub
                     End If
 
@@ -705,6 +712,7 @@ Partial Public Class Form1
                         'No encryption password entered
                         prgbardec.Visible = False
                         MsgBox("Please enter the Password you used to Encrypt the File", MsgBoxStyle.OkOnly, "Enter Password")
+                        IdleTimer.Start()
                         Exit Sub
                     Else
                         'CORRECT FILE!!!
@@ -791,6 +799,7 @@ Partial Public Class Form1
             If IO.File.Exists(txtFileDecrypted.Text) Then
                 IO.File.Delete(txtFileDecrypted.Text)
             End If
+            IdleTimer.Start()
             Exit Sub
         End Try
         'Clear Values

@@ -27,7 +27,7 @@ Public Class TripleDes
             cs.Close()
             Return Result
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     Public Function Decrypt(ByVal CipherText As Byte()) As String

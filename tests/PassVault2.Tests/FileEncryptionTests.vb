@@ -66,11 +66,42 @@ Public Class FileEncryptionTests
     End Sub
 
     <Fact>
+    Public Sub AWrongPasswordDecryptsNothingAndTheRightOneStillDoes()
+        Dim file As String = IO.Path.Combine(Dir, "plan.txt")
+        Encrypt(file, "right pw", False, True)
+        IO.File.Delete(file)
+        Dim d As Dialogs = Decrypt(file & ".encrypted", "wrong pw", False)
+        Assert.Contains("There was a problem with Decrypting this Data", d.Texts)
+        Assert.DoesNotContain("File Decrypted Successfully!", d.Texts)
+        Assert.False(IO.File.Exists(file))
+        ' and the encrypted file is not left open
+        IO.File.Open(file & ".encrypted", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        Assert.Contains("File Decrypted Successfully!", Decrypt(file & ".encrypted", "right pw", False).Texts)
+        Assert.Equal(Original, IO.File.ReadAllBytes(file))
+    End Sub
+
+    <Fact>
+    Public Sub AnEncryptionThatFailsKeepsTheOriginal()
+        Dim file As String = IO.Path.Combine(Dir, "report.txt")
+        ' A folder of that name stands where the encrypted file would be written
+        Directory.CreateDirectory(file & ".encrypted")
+        Dim d As Dialogs = Encrypt(file, "pw1234", True, False)
+        Assert.Contains("There was a problem encrypting this file", d.Texts)
+        Assert.DoesNotContain("File Encryption Complete!", d.Texts)
+        Assert.Equal(Original, IO.File.ReadAllBytes(file))
+        Assert.True(Form.IdleTimer.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub WithoutLeaveOriginalTheOriginalIsGone()
         Dim file As String = IO.Path.Combine(Dir, "secret.txt")
+        IO.File.WriteAllBytes(file, Original)
+        ' A second name for the original's data shows whether that data was written over
+        Diagnostics.Process.Start("ln", """" & file & """ """ & file & ".link""").WaitForExit()
         Dim d As Dialogs = Encrypt(file, "pw1234", True, False)
         Assert.Contains("safely delete the Unencrypted File", d.Texts)
         Assert.False(IO.File.Exists(file))
+        Assert.NotEqual(Original, IO.File.ReadAllBytes(file & ".link"))
         Assert.False(IO.File.Exists(file & "!!!!!!!!!"))
         Assert.Contains("File Decrypted Successfully!", Decrypt(file & ".encrypted", "pw1234", True).Texts)
         Assert.Equal(Original, IO.File.ReadAllBytes(file))

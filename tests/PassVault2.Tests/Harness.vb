@@ -7,7 +7,7 @@ Imports System.Reflection
 
 ' Answers the program's message boxes (under Mono each is a Form in Application.OpenForms)
 ' and keeps their texts, so that a test can assert on them. The answers are taken in turn: a
-' button's text for a message box, a path for a file dialog.
+' button's text for a message box, a path or Cancel for a file dialog.
 Public Class Dialogs
     Implements IDisposable
     Public ReadOnly Seen As New List(Of String)
@@ -33,7 +33,8 @@ Public Class Dialogs
                 Dim owner As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
                 Dim fileName As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), ComboBox)
                 fileName.Text = Answers.Dequeue()
-                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(owner, {Nothing, EventArgs.Empty})
+                Dim button As String = If(fileName.Text = "Cancel", "OnClickCancelButton", "OnClickOpenSaveButton")
+                GetType(FileDialog).GetMethod(button, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(owner, {Nothing, EventArgs.Empty})
             End If
             If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
             Seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))

@@ -161,6 +161,14 @@ Public Class VaultTests
         Assert.Equal(2, text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
         Assert.DoesNotContain("alice.m", text)
         Assert.DoesNotContain("p4ssw0rd", text)
+
+        ' A cancelled save leaves the last backup as it was
+        AddIdentity("Shop", "alice.s", "sh0pping", "")
+        Using d As New Dialogs("Cancel")
+            Main.MenuItem6.PerformClick()
+            Assert.Empty(d.Texts)
+        End Using
+        Assert.Equal(text, IO.File.ReadAllText(file))
     End Sub
 
     <Fact>
