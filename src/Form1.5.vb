@@ -58,10 +58,10 @@ Partial Public Class Form1
     Private Sub cmdDecryptEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDecryptEmail.Click
         IdleTime = 0
         Const START_RSA As Int32 = 171
+        Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
             Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
-            Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
             'Do a find(I hope) "---|dfy|<start>--->
             Dim defySTARTBlock As String = txtEmailDecrypt.Text
             Dim STARTBlockLoc As Int32 = defySTARTBlock.IndexOf("<----Start Elvalin Message---->")
@@ -99,6 +99,7 @@ Partial Public Class Form1
             PKEY = tmpPkey : IVKEY = tmpIVKey
 
         Catch
+            PKEY = tmpPkey : IVKEY = tmpIVKey
             MsgBox("Please Copy the Entire Contents of the Encrypted Email for successful Decryption." & vbNewLine & _
                    "If you have copied the entire Email it is possible that this message is corrupt or you are not the intended receipient.", MsgBoxStyle.Information, "Error - Try Again")
 
@@ -111,6 +112,7 @@ Partial Public Class Form1
         Dim indexinteger As Int32 'declared integer to hold it's index id
         Dim DefyMessage As String 'decleared string to hold defy email comment its base64
         Dim elx As Integer
+        Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
             'testing modules must be in a try
             indexinteger = cmbCryptoPals.SelectedIndex 'holds the index of the selected listbox item
@@ -129,7 +131,6 @@ Partial Public Class Form1
             Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
             Dim WTFrng As New RNG()
-            Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
             Dim NewB24() As Byte = New Byte(23) {}
             Dim NewB8() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()
@@ -181,6 +182,8 @@ Partial Public Class Form1
             PKEY = tmpPkey : IVKEY = tmpIVKey
             If SMTP = 1 Then cmdSendEmail.Enabled = True
         Catch
+            PKEY = tmpPkey : IVKEY = tmpIVKey
+            MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
         End Try
     End Sub
     Private Sub cmdCopyDEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -463,6 +466,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
         Dim indexinteger As Int32 'declared integer to hold it's index id
         Dim DefyMessage As String 'decleared string to hold defy email comment its base64
         Dim elx As Integer
+        Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
 
             'testing modules must be in a try
@@ -480,7 +484,6 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
             Dim WTFrng As New RNG()
-            Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
             Dim NewB24() As Byte = New Byte(23) {}
             Dim NewB8() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()
@@ -532,6 +535,8 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             cmdSendCryptoG.Enabled = True
 
         Catch
+            PKEY = tmpPkey : IVKEY = tmpIVKey
+            MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
         End Try
     End Sub
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing

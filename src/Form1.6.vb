@@ -15,8 +15,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Reloads identities, CryptoPals, received cryptograms and settings from the server, but only
-    ''' while lostFoc is 1. lostFoc is cleared only at the end of a successful load, so after any
-    ''' failure the next activation tries again.
+    ''' while lostFoc is 1. lostFoc is cleared at the end of a load, and also after a failure, so
+    ''' that the activation that follows the error message does not try again.
     ''' </summary>
     Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
@@ -153,7 +153,7 @@ Partial Public Class Form1
                                 xmlReader.Read()
 
                                 ' CInt throws on a non-numeric value; that lands in the Catch
-                                ' below and leaves lostFoc at 1.
+                                ' below.
                                 SMTP = CInt(xmlReader.Value)
 
                             ElseIf xmlReader.Name = "OnTop" Then
@@ -191,6 +191,7 @@ Partial Public Class Form1
 
             ' Any exception ends here with the same message, including a malformed reply or a bad
             ' number.
+            lostFoc = 0
             MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
 
         End Try
@@ -374,7 +375,8 @@ Partial Public Class Form1
 
         Catch
             ' Shown for every failure in this handler, including a missing or unreadable local
-            ' file.
+            ' file, which is closed again.
+            FileClose(1)
             MsgBox("Could Not Establish Connection with Elvalin.example. You will need to login again.", MsgBoxStyle.Information, "Connection Lost")
             Exit Sub
         End Try
@@ -506,6 +508,7 @@ Partial Public Class Form1
 
             End If
         Catch
+            FileClose(1)
             MsgBox("Could Not Establish Connection with Elvalin.example. You will need to login again.", MsgBoxStyle.Information, "Connection Lost")
             Exit Sub
         End Try

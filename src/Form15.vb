@@ -148,7 +148,7 @@ Public Class Form15
                 txtUsername.Text = sun
                 txtPassword.Text = spw
                 txtPort.Text = sprt
-                If sun.Length > 0 Then
+                If Len(sun) > 0 Then
                     ' Ticking the box raises CheckedChanged, which enables the port, login, NTLM
                     ' and SSL controls. The NTLM and SSL boxes below are ticked whether or not
                     ' they are enabled.

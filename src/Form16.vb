@@ -155,7 +155,7 @@ Public Class Form16
                 prgbar.PerformStep()
                 ' The authentication fields are added only when the service returned a user name.
                 ' Otherwise the server is used as is.
-                If mailuser.Length > 0 Then
+                If Len(mailuser) > 0 Then
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpauthenticate", mailpass)
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/sendusername", mailuser)
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/sendpassword", mailsecret)

@@ -667,7 +667,7 @@ lblInvalidVaultPass:
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
-            If LoggedIN = 1 Or 2 Then
+            If LoggedIN = 1 Or LoggedIN = 2 Then
                 If BackupPrompt = 1 Then
                     Dim result As Integer = MsgBox("We have detected changes to your Vault. Would you like to make a Local Backup?", MsgBoxStyle.YesNo, "Backup?")
                     Select Case result

@@ -131,6 +131,10 @@ Public Class Form3
                                     er = "An identity already exists with this Description. Try Again."
                                     status = "D"
                                     Exit While
+                                ElseIf .Value = "F" Then
+                                    er = "Could Not Establish Connection with vault-service.example. You will need to login again."
+                                    status = "F"
+                                    Exit While
                                 End If
 
                         End Select
@@ -138,7 +142,7 @@ Public Class Form3
                     End While
                 End With
 
-                If status <> "D" Then
+                If status = "" Then
 
                     BackupPrompt = 1
                     lostFoc = 1
@@ -180,6 +184,7 @@ Public Class Form3
 
         If Edit = True Then
             cmdAdd.Text = "Save"
+            cmbRand.SelectedIndex = 4
             Try
                 Dim uname As String = ""
                 Dim pass As String = ""
@@ -218,7 +223,7 @@ Public Class Form3
                                     uurl = .Value
                                 ElseIf .Name = "status" Then
                                     .Read()
-                                    If .Value = "F" Then Exit Try
+                                    If .Value = "F" Then MsgBox("Could Not Establish Connection with vault-service.example. You will need to login again.", MsgBoxStyle.Information, "Connection Lost") : Exit Try
                                 End If
                         End Select
                     End While

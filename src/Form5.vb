@@ -25,15 +25,13 @@ Public Class Form5
 
                     prgBar.Visible = True
 
-                    strVaultPass = txtNewPass.Text
-
                     'get new elib hash
 
                     Dim i As Integer
                     Dim k As Integer
                     Dim inputBytes() As Byte
                     Dim hash() As Byte
-                    inputBytes = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
+                    inputBytes = System.Text.Encoding.UTF8.GetBytes(txtNewPass.Text)
                     Dim hashValue As SHA512Managed
                     hashValue = New SHA512Managed()
                     hash = hashValue.ComputeHash(inputBytes)
@@ -51,7 +49,7 @@ Public Class Form5
                     hashValue64 = New SHA256Managed()
                     Dim inputBytes64() As Byte
                     Dim hash64() As Byte
-                    inputBytes64 = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
+                    inputBytes64 = System.Text.Encoding.UTF8.GetBytes(txtNewPass.Text)
                     hash64 = hashValue64.ComputeHash(inputBytes64)
                     newSKEY = ""
                     'get new skey
@@ -89,6 +87,7 @@ Public Class Form5
                                 If xmlReader.Value = "S" Then
                                     strRet = "S"
                                     SKEY = newSKEY
+                                    strVaultPass = txtNewPass.Text
                                 ElseIf xmlReader.Value = "F" Then
                                     strRet = "F"
                                 End If
@@ -111,6 +110,8 @@ Public Class Form5
             End If
         Catch
             MsgBox("Could Not Establish Connection: Try Again.", Microsoft.VisualBasic.MsgBoxStyle.OkOnly, "No Connection")
+            txtNewPass.Visible = True : txtVerifyNew.Visible = True : txtVerify.Visible = True
+            Label1.Visible = True : Label2.Visible = True : Label3.Visible = True
         End Try
         prgBar.Visible = False
     End Sub

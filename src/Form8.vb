@@ -55,7 +55,7 @@ Public Class Form8
                 NumPals = 0
             End If
         Catch
-            'pass
+            MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
         End Try
         Cursor.Current = Cursors.Arrow
         Me.Close()
@@ -100,7 +100,7 @@ Public Class Form8
                 NumPals = 0
             End If
         Catch
-            'pass
+            MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
         End Try
         Cursor.Current = Cursors.Arrow
         Me.Close()

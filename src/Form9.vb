@@ -26,11 +26,11 @@ Public Class Form9
     End Sub
 
     Private Sub cmdCryptoGram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCryptoGram.Click
+        Dim key() As Byte = PKEY
+        Dim IV() As Byte = IVKEY
         Try
             Dim encode As New UTF8Encoding()
             Dim goPP As New PublicPrivate
-            Dim key() As Byte = PKEY
-            Dim IV() As Byte = IVKEY
             Dim strBString As String
             Dim StartHeader, EndHeader, L1, L2, MessageCipherText, C3 As String
             Dim h As Integer
@@ -65,6 +65,8 @@ Public Class Form9
             cmdCryptoGram.Enabled = False
             ToolTip1.SetToolTip(txtCryptogram, "Decrypted CryptoGram Message")
         Catch ex As Exception
+            PKEY = key
+            IVKEY = IV
             MsgBox("There was a problem Decrypting this Message", MsgBoxStyle.Information, "Error")
         End Try
     End Sub

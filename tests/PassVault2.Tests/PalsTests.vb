@@ -114,8 +114,36 @@ Public Class PalsTests
         Fire(Main, "lstviewcrypto_ItemActivate")
         Dim gram As Form9 = OpenForm(Of Form9)()
         Assert.Equal("alice", gram.lblSenderName.Text)
+        ' A CryptoGram whose message is corrupt leaves the vault key as it was
+        Dim key As Byte() = Module1.PKEY, hex As String = gram.txtCryptogram.Text
+        Using d As New Dialogs()
+            gram.txtCryptogram.Text = hex.Substring(0, 62) & "2A" & hex.Substring(64)
+            Press(gram.cmdCryptoGram)
+            Assert.Equal("There was a problem Decrypting this Message", d.Texts)
+        End Using
+        Assert.Equal(key, Module1.PKEY)
+        gram.txtCryptogram.Text = hex
         Press(gram.cmdCryptoGram)
         Assert.Equal("Meet me at noon. Ünïcödé too.", gram.txtCryptogram.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AnEncryptionThatCannotReachTheServiceKeepsTheVaultKey()
+        Main = MakePals()
+        Dim key As Byte() = Module1.PKEY, iv As Byte() = Module1.IVKEY
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Main.cmbCryptoPals.SelectedItem = "alice"
+        Main.txtEmail.Text = "Hello"
+        Main.cmbCryptoGPal.SelectedItem = "alice"
+        Main.txtCryptoG.Text = "Hello"
+        Using New Dialogs()
+            Press(Main.cmdEncryptEmail)
+            Assert.Equal(key, Module1.PKEY)
+            Assert.Equal(iv, Module1.IVKEY)
+            Press(Main.cmdCryptoGEnc)
+            Assert.Equal(key, Module1.PKEY)
+            Assert.Equal(iv, Module1.IVKEY)
+        End Using
     End Sub
 
     <Fact>
@@ -166,6 +194,14 @@ Public Class PalsTests
             Press(Main.cmdDecryptEmail)
             Assert.Contains("Please Copy the Entire Contents of the Encrypted Email", d.Texts)
         End Using
+        ' An email whose keys open but whose message is corrupt leaves the vault key as it was
+        Dim key As Byte() = Module1.PKEY
+        Using d As New Dialogs()
+            Main.txtEmailDecrypt.Text = block.Replace("<----Start Elvalin Message---->" & vbCrLf, "<----Start Elvalin Message---->" & vbCrLf & "*")
+            Press(Main.cmdDecryptEmail)
+            Assert.Contains("Please Copy the Entire Contents of the Encrypted Email", d.Texts)
+        End Using
+        Assert.Equal(key, Module1.PKEY)
         Main.txtEmailDecrypt.Text = "Fwd:" & vbCrLf & block & vbCrLf & "> sent from my phone"
         Press(Main.cmdDecryptEmail)
         Assert.Equal("Dear Bob," & vbCrLf & "the code is 4711.", Main.txtEmailDecrypt.Text)

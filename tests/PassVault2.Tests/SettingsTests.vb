@@ -28,7 +28,17 @@ Public Class SettingsTests
         Assert.EndsWith("Incorrect Vault Password", ChangeKey("wrong", "new key", "new key"))
         Assert.EndsWith("Re-Enter Your New Vault Password", ChangeKey("alice key", "new key", "new kee"))
         Assert.EndsWith("Re-Enter Your New Vault Password", ChangeKey("alice key", "four", "four"))
-        Assert.EndsWith("You have successfully changed your Elvalin Security Key.", ChangeKey("alice key", "new key", "new key"))
+        ' With the service out of reach the key stays as it was, and the form is there for a retry
+        Dim service As String = Environment.GetEnvironmentVariable("ELVALIN_SERVICE")
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Assert.EndsWith("Could Not Establish Connection: Try Again.", ChangeKey("alice key", "new key", "new key"))
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", service)
+        Dim change As Form5 = OpenForm(Of Form5)()
+        Assert.True(change.txtVerify.Visible AndAlso change.Label3.Visible)
+        Using d As New Dialogs()
+            Press(change.cmdOK)
+            Assert.Equal("You have successfully changed your Elvalin Security Key.", d.Texts)
+        End Using
         Assert.Null(SignIn("alice", "alice123", "alice key"))
         Assert.NotNull(SignIn("alice", "alice123", "new key"))
     End Sub

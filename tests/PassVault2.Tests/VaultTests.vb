@@ -56,6 +56,13 @@ Public Class VaultTests
         Assert.Contains("You must enter a Username!", AddIdentity("Mail", "", "pass1", "").Texts)
         Assert.Empty(Main.cmbusernames.Items)
 
+        ' A request that the service refuses, as for an expired session, adds nothing
+        Dim session As String = Module1.SKEY
+        Module1.SKEY = "expired"
+        Assert.Contains("You will need to login again.", AddIdentity("Mail", "u", "pass1", "").Texts)
+        Module1.SKEY = session
+        Assert.Empty(Main.cmbusernames.Items)
+
         Assert.Empty(AddIdentity("Mail", "u", "pass1", "www.mail.test").Texts)
         Assert.Contains("An identity already exists with this Description", AddIdentity("Mail", "v", "pass2", "").Texts)
         Assert.Equal({"Mail"}, Main.cmbusernames.Items.Cast(Of String)().ToArray())
@@ -185,6 +192,21 @@ Public Class VaultTests
         Assert.Equal("p4ssw0rd", Main.txtPassword.Text)
         Assert.Equal("https://mail.test", Module1.strGWebsite)
         Assert.True(Main.cmdWebsite.Visible)
+
+        ' A damaged local file is refused, and the others still open, by mouse and by key
+        IO.File.WriteAllText(IO.Path.Combine(Module1.strDirectory, "Data", "1.dfy"), """damaged""")
+        Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0), key As New KeyEventArgs(Keys.Down)
+        For Each handler As String In {"cmbusernames_MouseUp", "cmbUsernames_KeyUp"}
+            Main.txtUser.Text = ""
+            Using d As New Dialogs()
+                Main.cmbusernames.SelectedItem = "Mail"
+                Fire(Main, handler, If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key))
+                Main.cmbusernames.SelectedItem = "Bank"
+                Fire(Main, handler, If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key))
+                Assert.Equal("Could Not Establish Connection with Elvalin.example. You will need to login again.", d.Texts)
+            End Using
+            Assert.Equal("alice.b", Main.txtUser.Text)
+        Next
     End Sub
 
     <Fact>
@@ -204,6 +226,18 @@ Public Class VaultTests
             Assert.Contains("Incorrect Elvalin Security Key for your Backup File", d.Seen(1))
         End Using
         Assert.True(Login.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub AReloadThatCannotReachTheServiceSaysSoOnce()
+        Module1.lostFoc = 1
+        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Using d As New Dialogs()
+            Fire(Main, "Form1_Activated")
+            ' Closing the message box activates the main window again
+            Fire(Main, "Form1_Activated")
+            Assert.Equal("Could Not Establish Connection: Try Again.", d.Texts)
+        End Using
     End Sub
 
     <Fact>
