@@ -15,8 +15,9 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Reloads identities, CryptoPals, received cryptograms and settings from the server, but only
-    ''' while lostFoc is 1. lostFoc is cleared at the end of a load, and also after a failure, so
-    ''' that the activation that follows the error message does not try again.
+    ''' while lostFoc is 1. lostFoc is cleared only at the end of a successful load, so after any
+    ''' failure the next activation tries again; the activation that closing the error message
+    ''' brings finds it cleared.
     ''' </summary>
     Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Try
@@ -153,7 +154,7 @@ Partial Public Class Form1
                                 xmlReader.Read()
 
                                 ' CInt throws on a non-numeric value; that lands in the Catch
-                                ' below.
+                                ' below and leaves lostFoc at 1.
                                 SMTP = CInt(xmlReader.Value)
 
                             ElseIf xmlReader.Name = "OnTop" Then
@@ -193,6 +194,7 @@ Partial Public Class Form1
             ' number.
             lostFoc = 0
             MsgBox("Could Not Establish Connection: Try Again.", , "No Connection")
+            lostFoc = 1
 
         End Try
     End Sub

@@ -38,6 +38,13 @@ Public Class FileEncryptionTests
         Assert.NotEqual(Original, IO.File.ReadAllBytes(file & ".encrypted"))
         IO.File.Delete(file)
 
+        ' A wrong password decrypts nothing, and leaves the encrypted file closed for the next try
+        Dim wrong As Dialogs = Decrypt(file & ".encrypted", "wrong pw", aes)
+        Assert.Contains("There was a problem with Decrypting this Data", wrong.Texts)
+        Assert.DoesNotContain("File Decrypted Successfully!", wrong.Texts)
+        Assert.False(IO.File.Exists(file))
+        IO.File.Open(file & ".encrypted", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+
         Assert.Contains("File Decrypted Successfully!", Decrypt(file & ".encrypted", "open sesame", aes).Texts)
         Assert.Equal(Original, IO.File.ReadAllBytes(file))
     End Sub
@@ -63,21 +70,6 @@ Public Class FileEncryptionTests
         Assert.Equal("my vault key", Form.txtFileDecryptPass.Text)
         Form.chkUsePass.Checked = False
         Assert.Equal("", Form.txtFilePass.Text)
-    End Sub
-
-    <Fact>
-    Public Sub AWrongPasswordDecryptsNothingAndTheRightOneStillDoes()
-        Dim file As String = IO.Path.Combine(Dir, "plan.txt")
-        Encrypt(file, "right pw", False, True)
-        IO.File.Delete(file)
-        Dim d As Dialogs = Decrypt(file & ".encrypted", "wrong pw", False)
-        Assert.Contains("There was a problem with Decrypting this Data", d.Texts)
-        Assert.DoesNotContain("File Decrypted Successfully!", d.Texts)
-        Assert.False(IO.File.Exists(file))
-        ' and the encrypted file is not left open
-        IO.File.Open(file & ".encrypted", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
-        Assert.Contains("File Decrypted Successfully!", Decrypt(file & ".encrypted", "right pw", False).Texts)
-        Assert.Equal(Original, IO.File.ReadAllBytes(file))
     End Sub
 
     <Fact>

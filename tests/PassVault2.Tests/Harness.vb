@@ -11,6 +11,8 @@ Imports System.Reflection
 Public Class Dialogs
     Implements IDisposable
     Public ReadOnly Seen As New List(Of String)
+    ' Runs once, as the first message box closes
+    Public OnClose As Action
     Private ReadOnly Answers As New Queue(Of String)
     Private WithEvents Watch As New Timer With {.Interval = 40}
 
@@ -43,6 +45,9 @@ Public Class Dialogs
             Dim pick As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = wanted)
             If pick Is Nothing Then pick = buttons.Last()
             pick.PerformClick()
+            Dim closing As Action = OnClose
+            OnClose = Nothing
+            If closing IsNot Nothing Then closing()
         Next
     End Sub
 

@@ -232,12 +232,18 @@ Public Class VaultTests
     Public Sub AReloadThatCannotReachTheServiceSaysSoOnce()
         Module1.lostFoc = 1
         Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
-        Using d As New Dialogs()
-            Fire(Main, "Form1_Activated")
-            ' Closing the message box activates the main window again
+        ' Closing the message box activates the main window again
+        Dim again As Dialogs = Nothing
+        Using d As New Dialogs() With {.OnClose = Sub()
+                                                      again = New Dialogs()
+                                                      Fire(Main, "Form1_Activated")
+                                                      again.Dispose()
+                                                  End Sub}
             Fire(Main, "Form1_Activated")
             Assert.Equal("Could Not Establish Connection: Try Again.", d.Texts)
         End Using
+        Assert.Empty(again.Seen)
+        Assert.Equal(1, Module1.lostFoc)
     End Sub
 
     <Fact>
