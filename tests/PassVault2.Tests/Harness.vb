@@ -201,6 +201,7 @@ End Module
 Public Class Service
     Implements IDisposable
     Private ReadOnly Proc As Process
+    Private ReadOnly Address As String
 
     Public Sub New(Optional version As String = "1.0.0.0", Optional accounts As String = "alice alice123 alice@mail.test" & vbLf & "bob bob12345 bob@mail.test" & vbLf & "carol carol123 carol@mail.test reset")
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
@@ -212,9 +213,17 @@ Public Class Service
         Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(Service).Assembly.CodeBase).LocalPath), "ElvalinService.exe")
         Proc = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & port & " """ & file & """ " & version) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Proc.StandardOutput.ReadLine()
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:" & port)
+        Address = "http://127.0.0.1:" & port
+        Reachable = True
         Module1.strDirectory = TempDir()
     End Sub
+
+    ' False points the program at a closed port on this machine, as when the network is down
+    Public WriteOnly Property Reachable As Boolean
+        Set(value As Boolean)
+            Environment.SetEnvironmentVariable("ELVALIN_SERVICE", If(value, Address, "http://127.0.0.1:1"))
+        End Set
+    End Property
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()

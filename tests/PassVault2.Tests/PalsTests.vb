@@ -131,7 +131,7 @@ Public Class PalsTests
     Public Sub AnEncryptionThatCannotReachTheServiceKeepsTheVaultKey()
         Main = MakePals()
         Dim key As Byte() = Module1.PKEY, iv As Byte() = Module1.IVKEY
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Svc.Reachable = False
         Main.cmbCryptoPals.SelectedItem = "alice"
         Main.txtEmail.Text = "Hello"
         Main.cmbCryptoGPal.SelectedItem = "alice"

@@ -29,10 +29,9 @@ Public Class SettingsTests
         Assert.EndsWith("Re-Enter Your New Vault Password", ChangeKey("alice key", "new key", "new kee"))
         Assert.EndsWith("Re-Enter Your New Vault Password", ChangeKey("alice key", "four", "four"))
         ' With the service out of reach the key stays as it was, and the form is there for a retry
-        Dim service As String = Environment.GetEnvironmentVariable("ELVALIN_SERVICE")
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Svc.Reachable = False
         Assert.EndsWith("Could Not Establish Connection: Try Again.", ChangeKey("alice key", "new key", "new key"))
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", service)
+        Svc.Reachable = True
         Dim change As Form5 = OpenForm(Of Form5)()
         Assert.True(change.txtVerify.Visible AndAlso change.Label3.Visible)
         Using d As New Dialogs()
@@ -197,8 +196,8 @@ Public Class SettingsTests
     Public Sub AnUnlockThatCannotOpenElvalinEndsTheProgram()
         Main = SignIn("alice", "alice123", "alice key", True)
         Main.MenuItem3.PerformClick()
-        ' The service can no longer be reached: a closed port on this machine
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        ' The service can no longer be reached
+        Svc.Reachable = False
         Using d As New Dialogs()
             Assert.True(RunsToTheEnd(Sub()
                                          Login.mnuOpenDefy.PerformClick()

@@ -197,12 +197,13 @@ Public Class VaultTests
         IO.File.WriteAllText(IO.Path.Combine(Module1.strDirectory, "Data", "1.dfy"), """damaged""")
         Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0), key As New KeyEventArgs(Keys.Down)
         For Each handler As String In {"cmbusernames_MouseUp", "cmbUsernames_KeyUp"}
+            Dim args As EventArgs = If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key)
             Main.txtUser.Text = ""
             Using d As New Dialogs()
                 Main.cmbusernames.SelectedItem = "Mail"
-                Fire(Main, handler, If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key))
+                Fire(Main, handler, args)
                 Main.cmbusernames.SelectedItem = "Bank"
-                Fire(Main, handler, If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key))
+                Fire(Main, handler, args)
                 Assert.Equal("Could Not Establish Connection with Elvalin.example. You will need to login again.", d.Texts)
             End Using
             Assert.Equal("alice.b", Main.txtUser.Text)
@@ -231,7 +232,7 @@ Public Class VaultTests
     <Fact>
     Public Sub AReloadThatCannotReachTheServiceSaysSoOnce()
         Module1.lostFoc = 1
-        Environment.SetEnvironmentVariable("ELVALIN_SERVICE", "http://127.0.0.1:1")
+        Svc.Reachable = False
         ' Closing the message box activates the main window again
         Dim again As Dialogs = Nothing
         Using d As New Dialogs() With {.OnClose = Sub()
