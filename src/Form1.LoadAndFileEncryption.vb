@@ -45,8 +45,8 @@ Partial Public Class Form1
             'Build PWKeys
             Dim UTF8 As New UTF8Encoding
             Dim ByteSourceText As Byte() = UTF8.GetBytes(strVaultPass)
-            Dim Md5 As SHA256Managed = New SHA256Managed()
-            Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+            Dim Sha As SHA256Managed = New SHA256Managed()
+            Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
             Dim Stream As IO.MemoryStream = New IO.MemoryStream()
             Dim i As Integer
             For i = 0 To ByteHash.Length - 1
@@ -410,8 +410,8 @@ Partial Public Class Form1
                                 'make password keys
                                 Dim UTF8 As New UTF8Encoding
                                 Dim ByteSourceText As Byte() = UTF8.GetBytes(Crypt)
-                                Dim Md5 As SHA256Managed = New SHA256Managed()
-                                Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+                                Dim Sha As SHA256Managed = New SHA256Managed()
+                                Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                                 Dim Stream As IO.MemoryStream = New IO.MemoryStream()
                                 Dim i As Integer
                                 For i = 0 To ByteHash.Length - 1
@@ -446,8 +446,8 @@ Partial Public Class Form1
                                 'make password keys
                                 Dim UTF8 As New UTF8Encoding
                                 Dim ByteSourceText As Byte() = UTF8.GetBytes(Crypt)
-                                Dim Md5 As SHA512Managed = New SHA512Managed()
-                                Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+                                Dim Sha As SHA512Managed = New SHA512Managed()
+                                Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                                 Dim Stream As IO.MemoryStream = New IO.MemoryStream()
                                 Dim i As Integer
                                 For i = 0 To ByteHash.Length - 1
@@ -494,8 +494,8 @@ Partial Public Class Form1
                                 pass = RNG.CreateRandom(intKeySize)
                                 Dim UTF8 As New UTF8Encoding
                                 Dim ByteSourceText As Byte() = UTF8.GetBytes(pass.TrimEnd(CChar("="), CChar("=")))
-                                Dim Md5 As SHA512Managed = New SHA512Managed()
-                                Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+                                Dim Sha As SHA512Managed = New SHA512Managed()
+                                Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                                 Dim Stream As IO.MemoryStream = New IO.MemoryStream()
                                 Dim i As Integer
                                 For i = 0 To ByteHash.Length - 1
@@ -725,8 +725,8 @@ Partial Public Class Form1
                             'make password keys
                             Dim UTF8 As New UTF8Encoding
                             Dim ByteSourceText As Byte() = UTF8.GetBytes(Crypt)
-                            Dim Md5 As SHA256Managed = New SHA256Managed()
-                            Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+                            Dim Sha As SHA256Managed = New SHA256Managed()
+                            Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                             Dim Stream As IO.MemoryStream = New IO.MemoryStream()
                             Dim i As Integer
                             For i = 0 To ByteHash.Length - 1
@@ -757,8 +757,8 @@ Partial Public Class Form1
                             'make password keys
                             Dim UTF8 As New UTF8Encoding
                             Dim ByteSourceText As Byte() = UTF8.GetBytes(Crypt)
-                            Dim Md5 As SHA512Managed = New SHA512Managed()
-                            Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
+                            Dim Sha As SHA512Managed = New SHA512Managed()
+                            Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                             Dim Stream As IO.MemoryStream = New IO.MemoryStream()
                             Dim i As Integer
                             For i = 0 To ByteHash.Length - 1
