@@ -60,7 +60,6 @@ Partial Public Class Form1
         Const START_RSA As Int32 = 171
         Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
-            Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
             'Do a find(I hope) "---|dfy|<start>--->
             Dim defySTARTBlock As String = txtEmailDecrypt.Text
@@ -128,9 +127,7 @@ Partial Public Class Form1
             ElibPal = SelectedObject
 
             'symKeys are generated and load the global symetric variables
-            Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
-            Dim WTFrng As New RNG()
             Dim NewB24() As Byte = New Byte(23) {}
             Dim NewB8() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()
@@ -481,9 +478,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             Dim selectedObject As String = cmbCryptoGPal.SelectedItem 'we use a string to hold the item as it is a list item
             txtCryptoG.MaxLength = 1000
             'symKeys are generated and load the global symetric variables
-            Dim utf8 As New System.Text.UTF8Encoding()
             Dim newPubPrivate As New PublicPrivate
-            Dim WTFrng As New RNG()
             Dim NewB24() As Byte = New Byte(23) {}
             Dim NewB8() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()

@@ -435,10 +435,8 @@ Partial Public Class Form1
 
                                 outputFile = txtEncryptedFile.Text
 
-                                'Set EncDec Instance
-                                Dim EncDec As New TripleDesFile
                                 'Encrypt
-                                EncDec.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
+                                TripleDesFile.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
 
                             ElseIf radAES.Checked = True Then
                                 Dim Crypt As String = txtFilePass.Text
@@ -471,10 +469,8 @@ Partial Public Class Form1
 
                                 outputFile = txtEncryptedFile.Text
 
-                                'Set EncDec Instance
-                                Dim EncDec As New AES
                                 'Encrypt
-                                EncDec.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
+                                AES.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
                             End If
 
                             If chkDelete.Checked() Then
@@ -489,7 +485,6 @@ Partial Public Class Form1
                                 'Build PWKeys
                                 'NOTE: Here we are passing the password of what so ever size we create.
                                 Dim intKeySize As Integer = 64
-                                Dim random As New RNG
                                 Dim pass As String
                                 pass = RNG.CreateRandom(intKeySize)
                                 Dim UTF8 As New UTF8Encoding
@@ -519,10 +514,8 @@ Partial Public Class Form1
 
                                 outputFile = txtDecryptedFile.Text & "!!!!!!!!!" 'This is a temp file
 
-                                'Set EncDec Instance
-                                Dim EncDec As New AES
                                 'Encrypt
-                                EncDec.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
+                                AES.EncryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbarenc)
 
 
                                 'THEN Coppy many times over so that it is overwritten
@@ -749,10 +742,8 @@ Partial Public Class Form1
 
                             outputFile = txtFileDecrypted.Text
 
-                            'Set EncDec Instance
-                            Dim EncDec As New TripleDesFile
                             'Decrypt
-                            EncDec.DecryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbardec)
+                            TripleDesFile.DecryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbardec)
                         ElseIf radAES2.Checked = True Then
                             'make password keys
                             Dim UTF8 As New UTF8Encoding
@@ -782,10 +773,8 @@ Partial Public Class Form1
 
                             outputFile = txtFileDecrypted.Text
 
-                            'Set EncDec Instance
-                            Dim EncDec As New AES
                             'Decrypt
-                            EncDec.DecryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbardec)
+                            AES.DecryptData(inputFile, outputFile, PKEYFILE, IVKEYFILE, prgbardec)
                         End If
 
                         'File Successfully Decrypted

@@ -198,9 +198,8 @@ Public Class Form13
         Dim NoOfChars As Integer
         Dim cryp As New Random
         NoOfChars = cryp.Next(10)
-        Dim NewMsg As New RNG()
         Dim DataStr As String
-        DataStr = NewMsg.CreateRandom(NoOfChars)
+        DataStr = RNG.CreateRandom(NoOfChars)
         DataStr = DataStr.TrimEnd(New Char() {"="c, "="c})
         DataStr = DataStr.Replace("+", "r")
 

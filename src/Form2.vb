@@ -748,7 +748,6 @@ lblInvalidVaultPass:
         Dim characters As Integer
         Dim objRanNum As Random = New Random
         characters = objRanNum.Next(10)
-        Dim RNG As New RNG()
         strPassword = RNG.CreateRandom(characters)
         strPassword = strPassword.TrimEnd("="c, "="c)
         strPassword = strPassword.Replace("+", "r")

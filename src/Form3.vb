@@ -167,7 +167,6 @@ Public Class Form3
     Private Sub cmdRandom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRandom.Click
         Dim rMax As Integer = cmbRand.SelectedItem + 2
         Dim rMin As Integer = cmbRand.SelectedItem
-        Dim r As New RNG
         Dim _password As String
 
         _password = RNG.CreateRandom(rMax)

@@ -29,7 +29,6 @@ Public Class Form9
         Dim key() As Byte = PKEY
         Dim IV() As Byte = IVKEY
         Try
-            Dim encode As New UTF8Encoding()
             Dim goPP As New PublicPrivate
             Dim strBString As String
             Dim StartHeader, EndHeader, L1, L2, MessageCipherText, C3 As String
