@@ -2,9 +2,7 @@ Imports System.Net.Mail
 Imports System.Security.Cryptography
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports Microsoft.Win32
-Imports PassVault2.General
 Imports PassVault2.Form2
-Imports PassVault2.CryptoPals
 Imports System.Web
 Imports System.Runtime.InteropServices.Marshal
 
