@@ -259,7 +259,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
                     tabEmailEncrypt.Text = "Email Encryption"
                     toolBtn = 2
                     If lstviewcrypto.Items.Count = 25 Then
-                        MsgBox("Your CryptoGram Inbox is Full!" & Chr(13) & "You must delete old Cryptograms in order to receive more.", MsgBoxStyle.Exclamation, "CryptoBox Limit 25")
+                        MsgBox("Your CryptoGram Inbox is Full!" & vbCr & "You must delete old Cryptograms in order to receive more.", MsgBoxStyle.Exclamation, "CryptoBox Limit 25")
                         Exit Sub
                     End If
                 Case 3
@@ -301,7 +301,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
     Private Sub cmdRemoveBuddy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveBuddy.Click 'removes buddy
         IdleTime = 0
         If lstManageCPals.SelectedItem = Nothing Then    'if nothing selected then give warning
-            MsgBox("You must Select a CryptoPal to Remove.", 0, "Select CryptoPal")
+            MsgBox("You must Select a CryptoPal to Remove.", MsgBoxStyle.OkOnly, "Select CryptoPal")
         Else
             ElibPal = CType(lstManageCPals.SelectedItem, String)
 

@@ -359,7 +359,7 @@ Partial Public Class Form1
 
             If LoggedIN = 3 Then
                 'We are loadinging a backup and we just said that the security key is incorrect, tell user to try again with correct key
-                MsgBox("This is probably because you entered the Incorrect Elvalin Security Key for your Backup File." & Chr(13) & Chr(10) & "Please Try Again with the correct Security Key.", MsgBoxStyle.OkOnly, "Incorrect Key")
+                MsgBox("This is probably because you entered the Incorrect Elvalin Security Key for your Backup File." & vbCrLf & "Please Try Again with the correct Security Key.", MsgBoxStyle.OkOnly, "Incorrect Key")
 
             End If
             'HERE WE CLOSE EVERYTHING
@@ -477,7 +477,7 @@ Partial Public Class Form1
                                 'Delete Ops
                             Else
                                 'Weak Delete
-                                MsgBox("We will now safely delete the Unencrypted File." & Chr(13) & Chr(10) & "This will take longer than Encrypting the File.", MsgBoxStyle.Information, "Deleting File")
+                                MsgBox("We will now safely delete the Unencrypted File." & vbCrLf & "This will take longer than Encrypting the File.", MsgBoxStyle.Information, "Deleting File")
                                 'Delete Original unencrypted file
 
                                 'Encrypt Data Again To make a File that is Super Encrypted without Key!

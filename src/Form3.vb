@@ -48,14 +48,14 @@ Public Class Form3
             End If
 
             If Not pword = pword2 Then
-                MsgBox("Your passwords do not match", 64, "Password Inconsistency")
+                MsgBox("Your passwords do not match", MsgBoxStyle.Information, "Password Inconsistency")
                 txtPass.Text = ""
                 txtPassVerify.Text = ""
                 prgbar.Value = 0
                 Exit Try
 
             ElseIf uname.Length <= 0 Then
-                MsgBox("You must enter a Username!", 0, "Username Required")
+                MsgBox("You must enter a Username!", MsgBoxStyle.OkOnly, "Username Required")
                 prgbar.Value = 0
                 Exit Try
         

@@ -47,9 +47,9 @@ Public Class Form9
             L1 = strD
             StartHeader = "<----Start Elvalin Message---->"
             intB = L1.IndexOf(StartHeader)
-            L1 = L1.Remove(intB, 31)
+            L1 = L1.Remove(intB, StartHeader.Length)
             EndHeader = "<----End Elvalin Message---->"
-            g3 = L1.IndexOf(EndHeader) : g4 = L1.Remove(g3, 29) : g5 = g4.Substring(g3)
+            g3 = L1.IndexOf(EndHeader) : g4 = L1.Remove(g3, EndHeader.Length) : g5 = g4.Substring(g3)
             C3 = g4.Remove(g3, g5.Length)
             L2 = g5.Remove(171, 172)
             MessageCipherText = g5.Remove(0, 172)

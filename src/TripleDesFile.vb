@@ -78,7 +78,7 @@ Public Class TripleDesFile
             progress.Value = 0
 
         Catch ex As Exception
-            MsgBox("There was a problem with Decrypting this Data: Please Try Again." & Chr(13) & "This could be due to using the wrong cryptography type for Decryption", MsgBoxStyle.Exclamation, "Decryption Error")
+            MsgBox("There was a problem with Decrypting this Data: Please Try Again." & vbCr & "This could be due to using the wrong cryptography type for Decryption", MsgBoxStyle.Exclamation, "Decryption Error")
             Throw
         Finally
             If fin IsNot Nothing Then fin.Close()
