@@ -68,33 +68,33 @@ Partial Public Class Form1
             STARTBlockLoc = defySTARTBlock.IndexOf("<----Start Elvalin Message---->")
             If STARTBlockLoc >= 0 Then defySTARTBlock = defySTARTBlock.Remove(STARTBlockLoc, 32)
             'in between cut out the <+-----+> blocks
-            Dim LenghtToEnd As Int32 = defySTARTBlock.IndexOf("<----Elvalin") - 2
-            Dim Message As String = defySTARTBlock.Remove(LenghtToEnd, defySTARTBlock.Length - LenghtToEnd)
+            Dim LengthToEnd As Int32 = defySTARTBlock.IndexOf("<----Elvalin") - 2
+            Dim Message As String = defySTARTBlock.Remove(LengthToEnd, defySTARTBlock.Length - LengthToEnd)
             Dim defyEndBlock As String = defySTARTBlock
             Dim ENDBlockLoc As Int32 = defyEndBlock.IndexOf("Key---->") + 8
             defyEndBlock = defyEndBlock.Remove(0, ENDBlockLoc)
-            Dim EndingGarbage As String = defyEndBlock
-            Dim ENDGarbageLoc As Int32 = EndingGarbage.IndexOf("<----End Elvalin Message---->") - 2
+            Dim KeyBlocks As String = defyEndBlock
+            Dim ENDMessageLoc As Int32 = KeyBlocks.IndexOf("<----End Elvalin Message---->") - 2
 
-            If ENDGarbageLoc > -1 Then
-                EndingGarbage = EndingGarbage.Remove(ENDGarbageLoc, 30)
+            If ENDMessageLoc > -1 Then
+                KeyBlocks = KeyBlocks.Remove(ENDMessageLoc, 30)
                 'remove garbage
-                If EndingGarbage.Length - ENDGarbageLoc >= 0 Then
-                    EndingGarbage = EndingGarbage.Remove(ENDGarbageLoc, EndingGarbage.Length - ENDGarbageLoc)
+                If KeyBlocks.Length - ENDMessageLoc >= 0 Then
+                    KeyBlocks = KeyBlocks.Remove(ENDMessageLoc, KeyBlocks.Length - ENDMessageLoc)
                 End If
             End If
 
             'recieved symetric key       
-            Dim DefySymKey As String = EndingGarbage.Remove(START_RSA, 172)
-            Dim DefySymIV As String = EndingGarbage.Remove(0, 172)
+            Dim DefySymKey As String = KeyBlocks.Remove(START_RSA, 172)
+            Dim DefySymIV As String = KeyBlocks.Remove(0, 172)
 
 
             PKEY = newPubPrivate.Decrypt(DefySymKey, privateKey)
             IVKEY = newPubPrivate.Decrypt(DefySymIV, privateKey)
             '3DES defy message 
-            Dim MessageKey As New TripleDes()
+            Dim TripleDes As New TripleDes()
 
-            txtEmailDecrypt.Text = MessageKey.Decrypt(Convert.FromBase64String(Message))
+            txtEmailDecrypt.Text = TripleDes.Decrypt(Convert.FromBase64String(Message))
             PKEY = tmpPkey : IVKEY = tmpIVKey
 
         Catch
@@ -110,7 +110,7 @@ Partial Public Class Form1
         IdleTime = 0
         Dim indexinteger As Int32 'declared integer to hold it's index id
         Dim DefyMessage As String 'decleared string to hold defy email comment its base64
-        Dim elx As Integer
+        Dim i As Integer
         Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
             'testing modules must be in a try
@@ -128,18 +128,17 @@ Partial Public Class Form1
 
             'symKeys are generated and load the global symetric variables
             Dim newPubPrivate As New PublicPrivate
-            Dim NewB24() As Byte = New Byte(23) {}
-            Dim NewB8() As Byte = New Byte(7) {}
+            Dim NewKey() As Byte = New Byte(23) {}
+            Dim NewIV() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()
-                keyRng.GetBytes(NewB24)
-                keyRng.GetBytes(NewB8)
+                keyRng.GetBytes(NewKey)
+                keyRng.GetBytes(NewIV)
             End Using
-            PKEY = NewB24
-            IVKEY = NewB8
-            Dim PHRaseOne As String = (txtEmail.Text) ' straight forward encode
-            Dim MessageKey As New TripleDes()
+            PKEY = NewKey
+            IVKEY = NewIV
+            Dim TripleDes As New TripleDes()
 
-            DefyMessage = Convert.ToBase64String(MessageKey.Encrypt(PHRaseOne))
+            DefyMessage = Convert.ToBase64String(TripleDes.Encrypt(txtEmail.Text))
             Dim objHTTP As New MSXML2.XMLHTTP
 
             objHTTP.open("POST", "https://elvalin.example/elvalin.php?", False)
@@ -163,18 +162,18 @@ Partial Public Class Form1
                 End If
             End While
             'decodes elib pk from the webservice with the unlocked function
-            Dim enyPub As String = ""
-            For elx = 1 To Len(publicKey) Step 2
-                enyPub = enyPub & Chr("&H" & Mid(publicKey, elx, 2))
+            Dim PubXml As String = ""
+            For i = 1 To Len(publicKey) Step 2
+                PubXml = PubXml & Chr("&H" & Mid(publicKey, i, 2))
             Next
-            publicKey = enyPub
-            Dim PPh As String = newPubPrivate.Encrypt(PKEY, publicKey)
-            Dim PPV As String = newPubPrivate.Encrypt(IVKEY, publicKey)
+            publicKey = PubXml
+            Dim EncKey As String = newPubPrivate.Encrypt(PKEY, publicKey)
+            Dim EncIV As String = newPubPrivate.Encrypt(IVKEY, publicKey)
             txtEmail.Text = vbNullString
             txtEmail.Text = "<----Start Elvalin Message---->" & vbNewLine
             txtEmail.AppendText(DefyMessage)
             txtEmail.AppendText(vbNewLine & "<----Elvalin Key---->")
-            txtEmail.AppendText(PPh & PPV)
+            txtEmail.AppendText(EncKey & EncIV)
             txtEmail.AppendText(vbNewLine & "<----End Elvalin Message---->")
             PKEY = tmpPkey : IVKEY = tmpIVKey
             If SMTP = 1 Then cmdSendEmail.Enabled = True
@@ -319,7 +318,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
         Try
 
             Dim index As Integer = lstviewcrypto.Items.IndexOf(lstviewcrypto.FocusedItem)
-            Dim itemFocused As String = CType(CryptogramIDs(index), String)
+            Dim itemFocused As String = CryptogramIDs(index)
 
             Dim objHTTP As New MSXML2.XMLHTTP
 
@@ -342,15 +341,15 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
                     Select Case RXML.Name
                         Case "msg"
                             RXML.Read()
-                            cryptoText = (RXML.Value)
+                            CryptoText = RXML.Value
 
                         Case Else
                     End Select
                 End If
             End While
 
-            CryptoSender = CType(lstviewcrypto.FocusedItem.Text, String)
-            cryptoDate = CType(lstviewcrypto.FocusedItem.SubItems(1).Text, String)
+            CryptoSender = lstviewcrypto.FocusedItem.Text
+            CryptoDate = lstviewcrypto.FocusedItem.SubItems(1).Text
 
             Dim showCrypto As New Form9
             showCrypto.Show()
@@ -372,7 +371,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             Dim eachindex As Integer
             While (checkedEnum.MoveNext() = True)
                 eachindex = CType(checkedEnum.Current, Integer)
-                CryptoID = CType(CryptogramIDs(eachindex), String)
+                CryptoID = CryptogramIDs(eachindex)
 
                 Dim objHTTP As New MSXML2.XMLHTTP
 
@@ -401,14 +400,13 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             End If
 
             Dim tosend As String = txtCryptoG.Text
-            Dim s As String = ""
+            Dim newCipher As String = ""
             Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(tosend)
 
             Dim i As Integer
             For i = LBound(bytes) To UBound(bytes)
-                s = s & Microsoft.VisualBasic.Right("0" & Hex$(bytes(i)), 2)
+                newCipher = newCipher & Microsoft.VisualBasic.Right("0" & Hex$(bytes(i)), 2)
             Next
-            Dim newCipher As String = s
 
 
             Dim objHTTP As New MSXML2.XMLHTTP
@@ -462,7 +460,7 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
 
         Dim indexinteger As Int32 'declared integer to hold it's index id
         Dim DefyMessage As String 'decleared string to hold defy email comment its base64
-        Dim elx As Integer
+        Dim i As Integer
         Dim tmpPkey() As Byte = PKEY, tmpIVKey() As Byte = IVKEY
         Try
 
@@ -479,18 +477,17 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
             txtCryptoG.MaxLength = 1000
             'symKeys are generated and load the global symetric variables
             Dim newPubPrivate As New PublicPrivate
-            Dim NewB24() As Byte = New Byte(23) {}
-            Dim NewB8() As Byte = New Byte(7) {}
+            Dim NewKey() As Byte = New Byte(23) {}
+            Dim NewIV() As Byte = New Byte(7) {}
             Using keyRng As New System.Security.Cryptography.RNGCryptoServiceProvider()
-                keyRng.GetBytes(NewB24)
-                keyRng.GetBytes(NewB8)
+                keyRng.GetBytes(NewKey)
+                keyRng.GetBytes(NewIV)
             End Using
-            PKEY = NewB24
-            IVKEY = NewB8
-            Dim PHRaseOne As String = (txtCryptoG.Text) ' straight forward encode
-            Dim MessageKey As New TripleDes()
+            PKEY = NewKey
+            IVKEY = NewIV
+            Dim TripleDes As New TripleDes()
 
-            DefyMessage = Convert.ToBase64String(MessageKey.Encrypt(PHRaseOne))
+            DefyMessage = Convert.ToBase64String(TripleDes.Encrypt(txtCryptoG.Text))
             Dim objHTTP As New MSXML2.XMLHTTP
 
             objHTTP.open("POST", "https://elvalin.example/elvalin.php?", False)
@@ -514,18 +511,18 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
                 End If
             End While
             'decodes elib pk from the webservice with the unlocked function
-            Dim enyPub As String = ""
-            For elx = 1 To Len(publicKey) Step 2
-                enyPub = enyPub & Chr("&H" & Mid(publicKey, elx, 2))
+            Dim PubXml As String = ""
+            For i = 1 To Len(publicKey) Step 2
+                PubXml = PubXml & Chr("&H" & Mid(publicKey, i, 2))
             Next
-            publicKey = enyPub
-            Dim PPh As String = newPubPrivate.Encrypt(PKEY, publicKey)
-            Dim PPV As String = newPubPrivate.Encrypt(IVKEY, publicKey)
+            publicKey = PubXml
+            Dim EncKey As String = newPubPrivate.Encrypt(PKEY, publicKey)
+            Dim EncIV As String = newPubPrivate.Encrypt(IVKEY, publicKey)
             txtCryptoG.Text = vbNullString
             txtCryptoG.Text = "<----Start Elvalin Message---->"
             txtCryptoG.AppendText(DefyMessage)
             txtCryptoG.AppendText("<----End Elvalin Message---->")
-            txtCryptoG.AppendText(PPh & PPV)
+            txtCryptoG.AppendText(EncKey & EncIV)
             PKEY = tmpPkey : IVKEY = tmpIVKey
             cmdSendCryptoG.Enabled = True
 

@@ -29,36 +29,34 @@ Public Class Form9
         Dim key() As Byte = PKEY
         Dim IV() As Byte = IVKEY
         Try
-            Dim goPP As New PublicPrivate
-            Dim strBString As String
-            Dim StartHeader, EndHeader, L1, L2, MessageCipherText, C3 As String
-            Dim h As Integer
-            Dim g3 As Integer
-            Dim g4 As String
-            Dim g5 As String
-            Dim intB As Integer
-            Dim strD As String
+            Dim newPubPrivate As New PublicPrivate
+            Dim HexText As String
+            Dim StartHeader, EndHeader, Message, EncryptedKey, EncryptedIV, MessageCipherText As String
+            Dim i As Integer
+            Dim EndIndex As Integer
+            Dim CipherAndKeys As String
+            Dim KeyBlocks As String
+            Dim StartIndex As Integer
             'Split apart the DefyKey from the CipherText Message.
-            strBString = txtCryptogram.Text
-            strD = ""
-            For h = 1 To Len(strBString) Step 2
-                strD = strD & Chr(CInt("&H" & Mid(strBString, h, 2)))
-            Next h
-            L1 = strD
+            HexText = txtCryptogram.Text
+            Message = ""
+            For i = 1 To Len(HexText) Step 2
+                Message = Message & Chr(CInt("&H" & Mid(HexText, i, 2)))
+            Next i
             StartHeader = "<----Start Elvalin Message---->"
-            intB = L1.IndexOf(StartHeader)
-            L1 = L1.Remove(intB, StartHeader.Length)
+            StartIndex = Message.IndexOf(StartHeader)
+            Message = Message.Remove(StartIndex, StartHeader.Length)
             EndHeader = "<----End Elvalin Message---->"
-            g3 = L1.IndexOf(EndHeader) : g4 = L1.Remove(g3, EndHeader.Length) : g5 = g4.Substring(g3)
-            C3 = g4.Remove(g3, g5.Length)
-            L2 = g5.Remove(171, 172)
-            MessageCipherText = g5.Remove(0, 172)
+            EndIndex = Message.IndexOf(EndHeader) : CipherAndKeys = Message.Remove(EndIndex, EndHeader.Length) : KeyBlocks = CipherAndKeys.Substring(EndIndex)
+            MessageCipherText = CipherAndKeys.Remove(EndIndex, KeyBlocks.Length)
+            EncryptedKey = KeyBlocks.Remove(171, 172)
+            EncryptedIV = KeyBlocks.Remove(0, 172)
             ' decrypt using RSA and my private key.
-            PKEY = goPP.Decrypt(L2, privateKey)
-            IVKEY = goPP.Decrypt(MessageCipherText, privateKey)
+            PKEY = newPubPrivate.Decrypt(EncryptedKey, privateKey)
+            IVKEY = newPubPrivate.Decrypt(EncryptedIV, privateKey)
             ' decrypt using IV and KEY.
-            Dim caTest As New TripleDes
-            txtCryptogram.Text = caTest.Decrypt(Convert.FromBase64String(C3))
+            Dim TripleDes As New TripleDes
+            txtCryptogram.Text = TripleDes.Decrypt(Convert.FromBase64String(MessageCipherText))
             PKEY = key
             IVKEY = IV
             cmdCryptoGram.Enabled = False
