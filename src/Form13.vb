@@ -30,8 +30,8 @@ Public Class Form13
 
         Cursor.Current = Cursors.WaitCursor
         Dim KeyEntry As String
-        Dim XMLReply As String, pStr As StringReader, tempers As System.Xml.XmlTextReader
-        Dim pPK As String, Key As Integer
+        Dim XMLReply As String, stringReader As StringReader, xmlReader As System.Xml.XmlTextReader
+        Dim status As String, identityID As Integer
 
         Try
             KeyEntry = txtVaultPass.Text
@@ -41,71 +41,71 @@ Public Class Form13
                     UnlockDefy = 0
                     systraytext = "Elvalin - Connected"
 
-                    Dim objForm14 As New Form1
-                    objForm14.Show()
+                    Dim frmMain As New Form1
+                    frmMain.Show()
 
                     Me.Close()
 
                 ElseIf UnlockDefy = 2 Then
                     UnlockDefy = 0
 
-                    Dim hash1bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
+                    Dim keyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
                     Dim sha As New System.Security.Cryptography.SHA512Managed()
-                    Dim hash3bytes As Byte() = sha.ComputeHash(hash1bytes)
-                    Dim hash3hex As String = ""
-                    Dim PK1 As String
-                    Dim SK1 As String, SK2 As String
-                    Dim pPrK As String
+                    Dim hashBytes As Byte() = sha.ComputeHash(keyBytes)
+                    Dim hashHex As String = ""
+                    Dim pk As String
+                    Dim encpk As String, encprk As String
+                    Dim prk As String
                     Dim i As Integer
-                    For i = LBound(hash3bytes) To UBound(hash3bytes)
-                        hash3hex += Microsoft.VisualBasic.Right("0" & Hex(hash3bytes(i)), 2)
+                    For i = LBound(hashBytes) To UBound(hashBytes)
+                        hashHex += Microsoft.VisualBasic.Right("0" & Hex(hashBytes(i)), 2)
 
                     Next
 
 
-                    PK1 = RSA.ToXmlString(False)
-                    pPrK = RSA.ToXmlString(True)
-                    privateKey = pPrK
+                    pk = RSA.ToXmlString(False)
+                    prk = RSA.ToXmlString(True)
+                    privateKey = prk
 
-                    SK1 = ""
-                    Dim hash2bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(PK1)
-                    For i = LBound(hash2bytes) To UBound(hash2bytes)
-                        SK1 += Microsoft.VisualBasic.Right("0" & Hex(hash2bytes(i)), 2)
-
-                    Next
-                    PK1 = SK1
-                    SK2 = ""
-                    Dim hash8bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(pPrK)
-                    For i = LBound(hash8bytes) To UBound(hash8bytes)
-                        SK2 += Microsoft.VisualBasic.Right("0" & Hex(hash8bytes(i)), 2)
+                    encpk = ""
+                    Dim pkBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(pk)
+                    For i = LBound(pkBytes) To UBound(pkBytes)
+                        encpk += Microsoft.VisualBasic.Right("0" & Hex(pkBytes(i)), 2)
 
                     Next
-                    pPrK = SK2
+                    pk = encpk
+                    encprk = ""
+                    Dim prkBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(prk)
+                    For i = LBound(prkBytes) To UBound(prkBytes)
+                        encprk += Microsoft.VisualBasic.Right("0" & Hex(prkBytes(i)), 2)
 
-                    Dim pFals As MSXML2.XMLHTTP
-                    pFals = New MSXML2.XMLHTTP
-                    pFals.open("POST", "https://vault.example/gateway.php?", False)
-                    pFals.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
+                    Next
+                    prk = encprk
+
+                    Dim http As MSXML2.XMLHTTP
+                    http = New MSXML2.XMLHTTP
+                    http.open("POST", "https://vault.example/gateway.php?", False)
+                    http.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
 
-                    pFals.send("act=iku" & "&usr=" & elibuser & "&pw=" & elibHash & "&pk=" & PK1 & "&prk=" & pPrK & "&sk=" & hash3hex & "&skey=" & SKEY)
-                    XMLReply = pFals.responseText
+                    http.send("act=iku" & "&usr=" & elibuser & "&pw=" & elibHash & "&pk=" & pk & "&prk=" & prk & "&sk=" & hashHex & "&skey=" & SKEY)
+                    XMLReply = http.responseText
 
-                    pStr = New StringReader(XMLReply)
-                    pPK = ""
-                    tempers = New System.Xml.XmlTextReader(pStr)
-                    tempers.XmlResolver = Nothing
-                    tempers.WhitespaceHandling = System.Xml.WhitespaceHandling.None
-                    tempers.MoveToContent()
-                    While tempers.Read()
-                        Select Case tempers.NodeType
+                    stringReader = New StringReader(XMLReply)
+                    status = ""
+                    xmlReader = New System.Xml.XmlTextReader(stringReader)
+                    xmlReader.XmlResolver = Nothing
+                    xmlReader.WhitespaceHandling = System.Xml.WhitespaceHandling.None
+                    xmlReader.MoveToContent()
+                    While xmlReader.Read()
+                        Select Case xmlReader.NodeType
                             Case System.Xml.XmlNodeType.Text
-                                pPK = tempers.Value
+                                status = xmlReader.Value
                         End Select
                     End While
-                    tempers.Close()
+                    xmlReader.Close()
 
-                    If pPK = "S" Then
+                    If status = "S" Then
                         MsgBox("You have successfully reset your Email/CryptoGram Encryption Keys.", MsgBoxStyle.OkOnly, "Encryption Keys Reset!")
                     Else
                         MsgBox("You have failed to reset your Email/CryptoGram Encryption Keys: You May Try Again.", MsgBoxStyle.Information, "Failed")
@@ -116,16 +116,16 @@ Public Class Form13
                 ElseIf UnlockDefy = 3 Then
                     UnlockDefy = 0
 
-                    Dim pDel As MSXML2.XMLHTTP
-                    pDel = New MSXML2.XMLHTTP
-                    pDel.open("POST", "https://vault.example/gateway.php?", False)
-                    pDel.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
+                    Dim http As MSXML2.XMLHTTP
+                    http = New MSXML2.XMLHTTP
+                    http.open("POST", "https://vault.example/gateway.php?", False)
+                    http.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
-                    pDel.send("act=del" & "&usr=" & elibuser & "&pw=" & elibHash & "&pun=" & ElibPal)
-                    Dim DelReply As String = pDel.responseText
+                    http.send("act=del" & "&usr=" & elibuser & "&pw=" & elibHash & "&pun=" & ElibPal)
+                    Dim DelReply As String = http.responseText
 
-                    Dim dStr As StringReader = New StringReader(DelReply)
-                    Dim delReader As System.Xml.XmlTextReader = New System.Xml.XmlTextReader(dStr)
+                    Dim delStringReader As StringReader = New StringReader(DelReply)
+                    Dim delReader As System.Xml.XmlTextReader = New System.Xml.XmlTextReader(delStringReader)
                     delReader.XmlResolver = Nothing
                     delReader.WhitespaceHandling = System.Xml.WhitespaceHandling.None
                     delReader.MoveToContent()
@@ -145,14 +145,14 @@ Public Class Form13
                 ElseIf UnlockDefy = 4 Then
                     UnlockDefy = 0
 
-                    Key = CInt(IdentityIDs(CInt(GBLintIndex)))
+                    identityID = CInt(IdentityIDs(CInt(GBLintIndex)))
 
-                    Dim pIdt As MSXML2.XMLHTTP
-                    pIdt = New MSXML2.XMLHTTP
-                    pIdt.open("POST", "https://vault.example/gateway.php?", False)
-                    pIdt.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
+                    Dim http As MSXML2.XMLHTTP
+                    http = New MSXML2.XMLHTTP
+                    http.open("POST", "https://vault.example/gateway.php?", False)
+                    http.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
-                    pIdt.send("act=idty&typ=del" & "&usr=" & elibuser & "&pw=" & elibHash & "&iid=" & CStr(Key))
+                    http.send("act=idty&typ=del" & "&usr=" & elibuser & "&pw=" & elibHash & "&iid=" & CStr(identityID))
 
                     BackupPrompt = 1
                     lostFoc = 1
@@ -196,8 +196,8 @@ Public Class Form13
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer.Tick
 
         Dim NoOfChars As Integer
-        Dim cryp As New Random
-        NoOfChars = cryp.Next(10)
+        Dim objRanNum As New Random
+        NoOfChars = objRanNum.Next(10)
         Dim DataStr As String
         DataStr = RNG.CreateRandom(NoOfChars)
         DataStr = DataStr.TrimEnd(New Char() {"="c, "="c})

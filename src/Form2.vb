@@ -135,16 +135,16 @@ Public Class Form2
                                     txtElibUser.Text = ""
                                     txtElibPass.Text = ""
                                     txtElibUser.Focus()
-                                    Dim attempId As String
+                                    Dim attemptId As String
                                     oXmlReader.Read()
                                     oXmlReader.Read()
                                     oXmlReader.Read()
                                     oXmlReader.Read()
-                                    attempId = oXmlReader.Value
+                                    attemptId = oXmlReader.Value
                                     Dim response As Integer = 1
                                     response = MsgBox("Your account has been locked out! Would you like to submit an unlock request?", MsgBoxStyle.YesNo, "Locked Out")
                                     If response = MsgBoxResult.Yes Then
-                                        System.Diagnostics.Process.Start("https://www.nexalink.example/elvalin/unlock_account.php?bid=" & attempId & "&usr=" & elibuser)
+                                        System.Diagnostics.Process.Start("https://www.nexalink.example/elvalin/unlock_account.php?bid=" & attemptId & "&usr=" & elibuser)
                                     End If
                                     Exit Try
                                 End If
@@ -175,8 +175,8 @@ lblInvalidLogin:
                         strEncrp = strEncrp & Microsoft.VisualBasic.Right("0" & Hex(Hash(i)), 2)
                     Next
                     Hash = Nothing
-                    Dim SHA256Managed As New SHA256Managed()
-                    Hash = SHA256Managed.ComputeHash(Pass)
+                    Dim SHA256 As New SHA256Managed()
+                    Hash = SHA256.ComputeHash(Pass)
                     Dim strKey As String = ""
                     For i = LBound(Hash) To UBound(Hash)
                         strKey = strKey & Microsoft.VisualBasic.Right("0" & Hex(Hash(i)), 2)
@@ -221,19 +221,19 @@ lblInvalidLogin:
                     While oXmlReader2.Read
                         Select Case oXmlReader2.NodeType
                             Case XmlNodeType.Text
-                                Dim hex1 As String
-                                hex1 = oXmlReader2.Value
-                                For i = 1 To Len(hex1) Step 2
-                                    privateKey = privateKey + Chr(CInt("&H" + Mid(hex1, i, 2)))
+                                Dim hexKey As String
+                                hexKey = oXmlReader2.Value
+                                For i = 1 To Len(hexKey) Step 2
+                                    privateKey = privateKey + Chr(CInt("&H" + Mid(hexKey, i, 2)))
                                 Next
                         End Select
                     End While
                     systraytext = "Elvalin - Connected"
                     NotifyIcon.Text = systraytext
                     Me.Hide()
-                    Dim frmLogin As New Form1()
+                    Dim frmMain As New Form1()
                     Timer.Stop()
-                    frmLogin.Show()
+                    frmMain.Show()
                     Exit Try
 lblInvalidVaultPass:
                 End If
@@ -274,8 +274,8 @@ lblInvalidVaultPass:
                         prk = encprk
                         prgBar.PerformStep()
                         Pass = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
-                        Dim SHA256Managed As New SHA256Managed()
-                        Hash = SHA256Managed.ComputeHash(Pass)
+                        Dim SHA256 As New SHA256Managed()
+                        Hash = SHA256.ComputeHash(Pass)
                         Dim strKey As String = ""
                         For i = LBound(Hash) To UBound(Hash)
                             strKey = strKey & Microsoft.VisualBasic.Right("0" & Hex(Hash(i)), 2)
@@ -308,9 +308,9 @@ lblInvalidVaultPass:
                             LoggedIN = 1
                             systraytext = "Elvalin - Connected"
                             NotifyIcon.Text = systraytext
-                            Dim frmLogin As New Form1()
+                            Dim frmMain As New Form1()
                             Timer.Stop()
-                            frmLogin.Show()
+                            frmMain.Show()
                             Me.Hide()
                             Exit Try
                         End If
@@ -323,8 +323,8 @@ lblInvalidVaultPass:
                 strVaultPass = txtVaultPass.Text
                 systraytext = "Elvalin - Not Connected"
                 NotifyIcon.Text = systraytext
-                Dim frmLogin As New Form1()
-                frmLogin.Show()
+                Dim frmMain As New Form1()
+                frmMain.Show()
                 Timer.Stop()
                 Me.Hide()
             ElseIf LoggedIN = 4 Then
@@ -358,8 +358,8 @@ lblInvalidVaultPass:
                 prk = encprk
                 prgBar.PerformStep()
                 Pass = System.Text.Encoding.UTF8.GetBytes(strVaultPass)
-                Dim SHA256Managed As New SHA256Managed()
-                Hash = SHA256Managed.ComputeHash(Pass)
+                Dim SHA256 As New SHA256Managed()
+                Hash = SHA256.ComputeHash(Pass)
                 Dim strKey As String = ""
                 For i = LBound(Hash) To UBound(Hash)
                     strKey = strKey & Microsoft.VisualBasic.Right("0" & Hex(Hash(i)), 2)
@@ -391,9 +391,9 @@ lblInvalidVaultPass:
                     LoggedIN = 1
                     systraytext = "Elvalin - Connected"
                     NotifyIcon.Text = systraytext
-                    Dim frmLogin As New Form1()
+                    Dim frmMain As New Form1()
                     Timer.Stop()
-                    frmLogin.Show()
+                    frmMain.Show()
                     Me.Hide()
                 Else
                     MsgBox("Invalid Elvalin Security Key. Please Try Again.", MsgBoxStyle.Information, "Failed")
