@@ -25,8 +25,7 @@ Public Class Form16
             xmlhttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
             xmlhttp.send("act=email_request&usr=" & Module1.elibuser & "&pw=" & Module1.elibHash & "&pal=" & Module1.ElibPal)
             body = xmlhttp.responseText
-            Dim xmlString As String = body
-            Dim stringReader As New System.IO.StringReader(xmlString)
+            Dim stringReader As New System.IO.StringReader(body)
             Dim xmlReader As New System.Xml.XmlTextReader(stringReader)
             ' With no resolver, any DTD or external entity in the reply is not fetched.
             xmlReader.XmlResolver = Nothing
@@ -85,11 +84,10 @@ Public Class Form16
                 xmlhttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
                 xmlhttp.send("act=smtp&typ=req&usr=" & Module1.elibuser & "&pw=" & Module1.elibHash & "&skey=" & Module1.SKEY)
                 body = xmlhttp.responseText
-                Dim xmlString As String = body
-                Dim stringReader As New System.IO.StringReader(xmlString)
+                Dim stringReader As New System.IO.StringReader(body)
                 Dim xmlReader As New System.Xml.XmlTextReader(stringReader)
                 xmlReader.XmlResolver = Nothing
-                Dim mailuser, mailpass, mailsecret, mailport, maildefault, mailssl, mailurl As String
+                Dim mailuser, mailauth, mailsecret, mailport, maildefault, mailssl, mailurl As String
                 xmlReader.WhitespaceHandling = System.Xml.WhitespaceHandling.All
 
                 xmlReader.MoveToContent()
@@ -110,7 +108,7 @@ Public Class Form16
                                 mailssl = xmlReader.Value
                             ElseIf xmlReader.Name = "sntlm" Then
                                 xmlReader.Read()
-                                mailpass = xmlReader.Value
+                                mailauth = xmlReader.Value
                             ElseIf xmlReader.Name = "spw" Then
                                 xmlReader.Read()
                                 mailsecret = xmlReader.Value
@@ -156,7 +154,7 @@ Public Class Form16
                 ' The authentication fields are added only when the service returned a user name.
                 ' Otherwise the server is used as is.
                 If Len(mailuser) > 0 Then
-                    message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpauthenticate", mailpass)
+                    message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpauthenticate", mailauth)
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/sendusername", mailuser)
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/sendpassword", mailsecret)
                     message.Fields.Add("http://schemas.microsoft.com/cdo/configuration/smtpserverport", mailport)

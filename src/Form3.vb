@@ -68,42 +68,42 @@ Public Class Form3
 
 
                 Dim i As Integer
-                Dim AB() As Byte
-                Dim AA As String = ""
+                Dim bytes() As Byte
+                Dim hexText As String = ""
 
-                AB = System.Text.Encoding.UTF8.GetBytes(uname)
+                bytes = System.Text.Encoding.UTF8.GetBytes(uname)
 
-                For i = LBound(AB) To UBound(AB)
-                    AA = AA & Microsoft.VisualBasic.Right("0" & Hex(AB(i)), 2)
+                For i = LBound(bytes) To UBound(bytes)
+                    hexText = hexText & Microsoft.VisualBasic.Right("0" & Hex(bytes(i)), 2)
                 Next
-                uname = AA
-                AA = Nothing
+                uname = hexText
+                hexText = Nothing
                 i = 0
 
-                AB = System.Text.Encoding.UTF8.GetBytes(pword)
+                bytes = System.Text.Encoding.UTF8.GetBytes(pword)
 
-                For i = LBound(AB) To UBound(AB)
-                    AA = AA & Microsoft.VisualBasic.Right("0" & Hex(AB(i)), 2)
+                For i = LBound(bytes) To UBound(bytes)
+                    hexText = hexText & Microsoft.VisualBasic.Right("0" & Hex(bytes(i)), 2)
                 Next
-                pword = AA
-                AA = Nothing
+                pword = hexText
+                hexText = Nothing
                 i = 0
 
-                AB = System.Text.Encoding.UTF8.GetBytes(uurl)
+                bytes = System.Text.Encoding.UTF8.GetBytes(uurl)
 
-                For i = LBound(AB) To UBound(AB)
-                    AA = AA & Microsoft.VisualBasic.Right("0" & Hex(AB(i)), 2)
+                For i = LBound(bytes) To UBound(bytes)
+                    hexText = hexText & Microsoft.VisualBasic.Right("0" & Hex(bytes(i)), 2)
                 Next
-                uurl = AA
-                AA = Nothing
+                uurl = hexText
+                hexText = Nothing
                 i = 0
 
-                AB = System.Text.Encoding.UTF8.GetBytes(description)
+                bytes = System.Text.Encoding.UTF8.GetBytes(description)
 
-                For i = LBound(AB) To UBound(AB)
-                    AA = AA & Microsoft.VisualBasic.Right("0" & Hex(AB(i)), 2)
+                For i = LBound(bytes) To UBound(bytes)
+                    hexText = hexText & Microsoft.VisualBasic.Right("0" & Hex(bytes(i)), 2)
                 Next
-                description = AA
+                description = hexText
 
 
                 prgbar.PerformStep()

@@ -45,17 +45,17 @@ Public Class Form5
 
                     'end get new elib hash
 
-                    Dim hashValue64 As SHA256Managed
-                    hashValue64 = New SHA256Managed()
-                    Dim inputBytes64() As Byte
-                    Dim hash64() As Byte
-                    inputBytes64 = System.Text.Encoding.UTF8.GetBytes(txtNewPass.Text)
-                    hash64 = hashValue64.ComputeHash(inputBytes64)
+                    Dim hashValue256 As SHA256Managed
+                    hashValue256 = New SHA256Managed()
+                    Dim inputBytes256() As Byte
+                    Dim hash256() As Byte
+                    inputBytes256 = System.Text.Encoding.UTF8.GetBytes(txtNewPass.Text)
+                    hash256 = hashValue256.ComputeHash(inputBytes256)
                     newSKEY = ""
                     'get new skey
 
-                    For k = LBound(hash64) To UBound(hash64)
-                        newSKEY = newSKEY & Microsoft.VisualBasic.Right("0" & Hex(hash64(k)), 2)
+                    For k = LBound(hash256) To UBound(hash256)
+                        newSKEY = newSKEY & Microsoft.VisualBasic.Right("0" & Hex(hash256(k)), 2)
                     Next
                     'end get new skey
 
@@ -68,9 +68,9 @@ Public Class Form5
                     objHTTP.open("POST", strUrl, False)
                     objHTTP.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
                     objHTTP.send("act=change_sk&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&nskey=" & newSKEY & "&nhash=" & elibhashnew)
-                    Dim str1 As String
-                    str1 = objHTTP.responseText
-                    Dim stringReader As New StringReader(str1)
+                    Dim reply As String
+                    reply = objHTTP.responseText
+                    Dim stringReader As New StringReader(reply)
                     Dim xmlReader As New XmlTextReader(stringReader)
                     xmlReader.DtdProcessing = DtdProcessing.Ignore
                     xmlReader.XmlResolver = Nothing

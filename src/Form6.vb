@@ -38,7 +38,7 @@ Public Class Form6
         ' Read the response from the Elvalin Server
 
         ' Load all text in the XMLHTTP object response.
-        Dim content As String = CStr(http.responseText)
+        Dim content As String = http.responseText
         sreader = New StringReader(content)
         xreader = New XmlTextReader(sreader)
         Dim returnvalue As String

@@ -19,8 +19,7 @@ Public Class Form8
         Try
             Dim palId As String = lblElibId.Text
             Dim invId As String = lblInvnum.Text
-            Dim invUser As String = lblUser.Text
-            Dim temp As String 'need to pull the custom error messages from the response
+            Dim reply As String 'need to pull the custom error messages from the response
             'xmlhttp object for pull request
             Dim xmlhttp As MSXML2.XMLHTTP
             xmlhttp = New MSXML2.XMLHTTP 'client side HTTP Object
@@ -28,8 +27,8 @@ Public Class Form8
             xmlhttp.open("POST", "https://service.example/gateway.php?", False)
             xmlhttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
             xmlhttp.send("act=acpt&usr=" & elibuser & "&pw=" & elibHash & "&palid=" & palId & "&invid=" & invId)
-            temp = xmlhttp.responseText
-            Dim stringReader As New StringReader(temp)
+            reply = xmlhttp.responseText
+            Dim stringReader As New StringReader(reply)
             Dim outputValue As String = ""
             Dim xmlReader As XmlTextReader
             xmlReader = New XmlTextReader(stringReader)
@@ -69,16 +68,15 @@ Public Class Form8
         Try
             Dim palId As String = lblElibId.Text
             Dim invId As String = lblInvnum.Text
-            Dim invUser As String = lblUser.Text
-            Dim temp As String 'need to pull the custom error messages from the response
+            Dim reply As String 'need to pull the custom error messages from the response
             'xmlhttp object for pull request
             Dim xmlhttp As MSXML2.XMLHTTP
             xmlhttp = New MSXML2.XMLHTTP 'client side HTTP Object
             xmlhttp.open("POST", "https://service.example/gateway.php?", False)
             xmlhttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
             xmlhttp.send("act=rej&usr=" & elibuser & "&pw=" & elibHash & "&palid=" & palId & "&invid=" & invId)
-            temp = xmlhttp.responseText
-            Dim stringReader As New StringReader(temp)
+            reply = xmlhttp.responseText
+            Dim stringReader As New StringReader(reply)
             Dim outputValue As String = ""
             Dim xmlReader As XmlTextReader
             xmlReader = New XmlTextReader(stringReader)
@@ -107,21 +105,18 @@ Public Class Form8
     End Sub
 
     Private Sub Form8_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim str As String
         Me.Location = WindowPosition 'set position to passed form position
         Me.TopMost = True
         ' lblUser must be set before Load, because the link text is built only here.
-        str = lblUser.Text & "'s Profile"
-        lnkInvProfile.Text = str
+        lnkInvProfile.Text = lblUser.Text & "'s Profile"
     End Sub
 
     Private Sub lnkInvProfile_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkInvProfile.LinkClicked
         Dim token As Integer
         'generate user TOKEN
-        Dim y As New RNGCryptoServiceProvider
-        Dim x As Integer = 25
+        Dim rng As New RNGCryptoServiceProvider
         Dim buf(3) As Byte
-        y.GetBytes(buf)
+        rng.GetBytes(buf)
         ' Four random bytes read as a UInt32, reduced mod 49999996 and shifted by 4, give a token
         ' from 4 to 49999999, which always fits an Integer; e.g. 50000000 becomes 4 + 4 = 8.
         token = CInt(4 + (BitConverter.ToUInt32(buf, 0) Mod 49999996UI)) 'generate random token for user profile access
