@@ -208,7 +208,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub txtUser_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles txtUser.GiveFeedback
+    Private Sub txtUser_GiveFeedback(ByVal sender As System.Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles txtUser.GiveFeedback
 
         IdleTime = 0
 

@@ -143,20 +143,19 @@ Partial Public Class Form1
                 'HERE we begin to connect with the server. We need to spin a new thread while we do this
                 'so that the app can load. That is the start of the idle timer but it is disabled at first.
                 IdleTimer.Start()
-                Dim li As New ListViewItem
-                Dim chIteam As System.Windows.Forms.ColumnHeader
+                Dim chItem As System.Windows.Forms.ColumnHeader
 
                 lstviewcrypto.View = View.Details
 
                 'set up columns
-                chIteam = New ColumnHeader
-                chIteam.Text = "Sender"
-                chIteam.Width = 103
-                lstviewcrypto.Columns.Add(chIteam)
-                chIteam = New ColumnHeader
-                chIteam.Text = "Date(GMT)"
-                chIteam.Width = 115
-                lstviewcrypto.Columns.Add(chIteam)
+                chItem = New ColumnHeader
+                chItem.Text = "Sender"
+                chItem.Width = 103
+                lstviewcrypto.Columns.Add(chItem)
+                chItem = New ColumnHeader
+                chItem.Text = "Date(GMT)"
+                chItem.Width = 115
+                lstviewcrypto.Columns.Add(chItem)
 
                 NumPals = 0 'This variable keeps track of how many invites I have received from other users, if none no popups
 
@@ -488,7 +487,7 @@ Partial Public Class Form1
                                 Dim pass As String
                                 pass = RNG.CreateRandom(intKeySize)
                                 Dim UTF8 As New UTF8Encoding
-                                Dim ByteSourceText As Byte() = UTF8.GetBytes(pass.TrimEnd(CChar("="), CChar("=")))
+                                Dim ByteSourceText As Byte() = UTF8.GetBytes(pass.TrimEnd("="c, "="c))
                                 Dim Sha As SHA512Managed = New SHA512Managed()
                                 Dim ByteHash As Byte() = Sha.ComputeHash(ByteSourceText)
                                 Dim Stream As IO.MemoryStream = New IO.MemoryStream()
@@ -629,7 +628,7 @@ Partial Public Class Form1
         Clipboard.SetDataObject(txtPassword.Text, False)
     End Sub
 
-    Private Sub txtpassword_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles txtPassword.GiveFeedback
+    Private Sub txtPassword_GiveFeedback(ByVal sender As Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles txtPassword.GiveFeedback
         'Change to wait
         IdleTime = 0
         e.UseDefaultCursors = False

@@ -24,8 +24,8 @@ Partial Public Class Form1
     End Sub
     Private Sub mnuEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEmail.Click
         IdleTime = 0
-        Dim EmailForm2 As New Form15
-        EmailForm2.Show()
+        Dim emailform As New Form15
+        emailform.Show()
     End Sub
     Private Sub cmdSendEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSendEmail.Click
         IdleTime = 0
@@ -124,9 +124,9 @@ Partial Public Class Form1
         Try
             Dim MyCall As New Net.WebClient
             Dim inStream As System.IO.Stream = MyCall.OpenRead(url)
-            Dim download_Renamed As New Bitmap(inStream)
+            Dim download As New Bitmap(inStream)
             inStream.Close()
-            GetAd = download_Renamed
+            GetAd = download
             Exit Function
         Catch
         End Try

@@ -65,12 +65,12 @@ Partial Public Class Form1
                 MyHttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
                 MyHttp.send("act=grab" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY)
-                Dim strrValues As String
-                strrValues = MyHttp.responseText
-                Dim xmlSReader As StringReader = New StringReader(strrValues)
+                Dim strValues As String
+                strValues = MyHttp.responseText
+                Dim xmlSReader As StringReader = New StringReader(strValues)
                 Dim xmlReader As XmlTextReader = New XmlTextReader(xmlSReader)
-                Dim b As Integer = 0
-                Dim c As Integer = 0
+                Dim arrayuser As Integer = 0
+                Dim arraycrypt As Integer = 0
                 ' Whitespace nodes are skipped, and the fixed Read counts below depend on that.
                 ' Each run of three Reads steps from one text value over the end tag and the next
                 ' start tag to that element's text. The reply must keep its element order and give
@@ -98,12 +98,12 @@ Partial Public Class Form1
                                 xmlReader.Read()
                                 xmlReader.Read()
 
-                                ' IdentityIDs(b) is the server id for cmbusernames item b. The
-                                ' combo and the array grow together, and the selection handlers
-                                ' rely on that index match.
-                                ReDim Preserve IdentityIDs(b)
-                                IdentityIDs(b) = xmlReader.Value
-                                b = b + 1
+                                ' IdentityIDs(arrayuser) is the server id for cmbusernames item
+                                ' arrayuser. The combo and the array grow together, and the selection
+                                ' handlers rely on that index match.
+                                ReDim Preserve IdentityIDs(arrayuser)
+                                IdentityIDs(arrayuser) = xmlReader.Value
+                                arrayuser = arrayuser + 1
                             ElseIf xmlReader.Name = "sendername" Then
                                 xmlReader.Read()
 
@@ -113,11 +113,11 @@ Partial Public Class Form1
                                 xmlReader.Read()
                                 xmlReader.Read()
 
-                                ' CryptogramIDs(c) holds the id for lstviewcrypto row c, in the
-                                ' same order as the rows are added.
-                                ReDim Preserve CryptogramIDs(c)
-                                CryptogramIDs(c) = xmlReader.Value
-                                c = c + 1
+                                ' CryptogramIDs(arraycrypt) holds the id for lstviewcrypto row
+                                ' arraycrypt, in the same order as the rows are added.
+                                ReDim Preserve CryptogramIDs(arraycrypt)
+                                CryptogramIDs(arraycrypt) = xmlReader.Value
+                                arraycrypt = arraycrypt + 1
 
                                 xmlReader.Read()
                                 xmlReader.Read()
@@ -289,17 +289,17 @@ Partial Public Class Form1
                 bytwebvalue = Convert.FromBase64String(strwebvalue)
                 bytNote = Convert.FromBase64String(strNote)
 
-                Dim strDecryptUser, strDecryptPassword, strDecryptW, strDecryptN As String
+                Dim strDecryptUser, strDecryptPassword, strDecryptWebsite, strDecryptNote As String
                 strDecryptUser = NewTDES.Decrypt(bytuservalue) 'Decrypt the Username
                 strDecryptPassword = NewTDES.Decrypt(bytpassvalue) 'Decrypt the Password
-                strDecryptW = NewTDES.Decrypt(bytwebvalue) 'Decrypt the website
-                strDecryptN = NewTDES.Decrypt(bytNote) 'Decrypt the Note
+                strDecryptWebsite = NewTDES.Decrypt(bytwebvalue) 'Decrypt the website
+                strDecryptNote = NewTDES.Decrypt(bytNote) 'Decrypt the Note
 
                 Me.txtPassword.Text = strDecryptPassword 'Pass Password to the txtbox
-                strGWebsite = strDecryptW 'Save website value to strGWebsite
+                strGWebsite = strDecryptWebsite 'Save website value to strGWebsite
                 Me.txtUser.Text = strDecryptUser 'Pass the Username to txtbox
 
-                If strDecryptW.Length > 0 Then
+                If strDecryptWebsite.Length > 0 Then
                     Me.cmdWebsite.Visible = True
                 Else
                     Me.cmdWebsite.Visible = False
@@ -319,18 +319,18 @@ Partial Public Class Form1
 
                 idx = cmbusernames.SelectedIndex
                 ' IdentityIDs is indexed in step with cmbusernames, as filled by the last load.
-                Dim idx2 As Integer = CInt(IdentityIDs(idx))
+                Dim identityID As Integer = CInt(IdentityIDs(idx))
 
                 Dim MyHttp As New MSXML2.XMLHTTP
 
                 MyHttp.open("POST", "https://elvalin.example/elvalin.php?", False)
                 MyHttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
-                MyHttp.send("act=idty" & "&typ=req" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&iid=" & idx2)
+                MyHttp.send("act=idty" & "&typ=req" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&iid=" & identityID)
 
-                Dim strrValues As String
-                strrValues = MyHttp.responseText
-                Dim xmlSReader As StringReader = New StringReader(strrValues)
+                Dim strValues As String
+                strValues = MyHttp.responseText
+                Dim xmlSReader As StringReader = New StringReader(strValues)
                 Dim xmlReader As XmlTextReader = New XmlTextReader(xmlSReader)
                 xmlReader.WhitespaceHandling = WhitespaceHandling.All
                 xmlReader.MoveToContent()
@@ -388,7 +388,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Same steps as cmbusernames_MouseUp, run when a key is released; keep the two in step.
     ''' </summary>
-    Private Sub cmbUsernames_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbusernames.KeyUp
+    Private Sub cmbusernames_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbusernames.KeyUp
         Try
 
             IdleTime = 0
@@ -432,17 +432,17 @@ Partial Public Class Form1
                 bytwebvalue = Convert.FromBase64String(strwebvalue)
                 bytNote = Convert.FromBase64String(strNote)
 
-                Dim strDecryptUser, strDecryptPassword, strDecryptW, strDecryptN As String
+                Dim strDecryptUser, strDecryptPassword, strDecryptWebsite, strDecryptNote As String
                 strDecryptUser = NewTDES.Decrypt(bytuservalue) 'Decrypt the Username
                 strDecryptPassword = NewTDES.Decrypt(bytpassvalue) 'Decrypt the Password
-                strDecryptW = NewTDES.Decrypt(bytwebvalue) 'Decrypt the website
-                strDecryptN = NewTDES.Decrypt(bytNote) 'Decrypt the Note
+                strDecryptWebsite = NewTDES.Decrypt(bytwebvalue) 'Decrypt the website
+                strDecryptNote = NewTDES.Decrypt(bytNote) 'Decrypt the Note
 
                 Me.txtPassword.Text = strDecryptPassword 'Pass Password to the txtbox
-                strGWebsite = strDecryptW 'Save website value to strGWebsite
+                strGWebsite = strDecryptWebsite 'Save website value to strGWebsite
                 Me.txtUser.Text = strDecryptUser 'Pass the Username to txtbox
 
-                If strDecryptW.Length > 0 Then
+                If strDecryptWebsite.Length > 0 Then
                     Me.cmdWebsite.Visible = True
                 Else
                     Me.cmdWebsite.Visible = False
@@ -461,18 +461,18 @@ Partial Public Class Form1
                 Dim idx As Integer
 
                 idx = cmbusernames.SelectedIndex
-                Dim idx2 As Integer = CInt(IdentityIDs(idx))
+                Dim identityID As Integer = CInt(IdentityIDs(idx))
 
                 Dim MyHttp As New MSXML2.XMLHTTP
 
                 MyHttp.open("POST", "https://elvalin.example/elvalin.php?", False)
                 MyHttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
-                MyHttp.send("act=idty" & "&typ=req" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&iid=" & idx2)
+                MyHttp.send("act=idty" & "&typ=req" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&iid=" & identityID)
 
-                Dim strrValues As String
-                strrValues = MyHttp.responseText
-                Dim xmlSReader As StringReader = New StringReader(strrValues)
+                Dim strValues As String
+                strValues = MyHttp.responseText
+                Dim xmlSReader As StringReader = New StringReader(strValues)
                 Dim xmlReader As XmlTextReader = New XmlTextReader(xmlSReader)
                 xmlReader.WhitespaceHandling = WhitespaceHandling.All
                 xmlReader.MoveToContent()
@@ -658,12 +658,12 @@ Partial Public Class Form1
             MyHttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
             MyHttp.send("act=grab" & "&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY)
-            Dim strrValues As String
-            strrValues = MyHttp.responseText
-            Dim xmlSReader As StringReader = New StringReader(strrValues)
+            Dim strValues As String
+            strValues = MyHttp.responseText
+            Dim xmlSReader As StringReader = New StringReader(strValues)
             Dim xmlReader As XmlTextReader = New XmlTextReader(xmlSReader)
-            Dim b As Integer = 0
-            Dim c As Integer = 0
+            Dim arrayuser As Integer = 0
+            Dim arraycrypt As Integer = 0
             xmlReader.WhitespaceHandling = WhitespaceHandling.None
             xmlReader.MoveToContent()
             Do While (xmlReader.Read())
@@ -685,9 +685,9 @@ Partial Public Class Form1
                             xmlReader.Read()
                             xmlReader.Read()
 
-                            ReDim Preserve IdentityIDs(b)
-                            IdentityIDs(b) = xmlReader.Value
-                            b = b + 1
+                            ReDim Preserve IdentityIDs(arrayuser)
+                            IdentityIDs(arrayuser) = xmlReader.Value
+                            arrayuser = arrayuser + 1
                         ElseIf xmlReader.Name = "sendername" Then
                             xmlReader.Read()
 
@@ -697,9 +697,9 @@ Partial Public Class Form1
                             xmlReader.Read()
                             xmlReader.Read()
 
-                            ReDim Preserve CryptogramIDs(c)
-                            CryptogramIDs(c) = xmlReader.Value
-                            c = c + 1
+                            ReDim Preserve CryptogramIDs(arraycrypt)
+                            CryptogramIDs(arraycrypt) = xmlReader.Value
+                            arraycrypt = arraycrypt + 1
 
                             xmlReader.Read()
                             xmlReader.Read()
@@ -843,7 +843,7 @@ Partial Public Class Form1
 
             If ElibPal <> Nothing Then
 
-                Dim rnd1 As Integer
+                Dim token As Integer
                 Dim rndBytes(3) As Byte
                 Using rng As New RNGCryptoServiceProvider
                     rng.GetBytes(rndBytes)
@@ -851,18 +851,18 @@ Partial Public Class Form1
                 ' Four random bytes are read as an unsigned value, reduced modulo 49,999,996 and
                 ' offset by 4. That gives a token from 4 to 49,999,999, which always fits CInt.
                 ' Example: 100,000,000 Mod 49,999,996 = 8, so the token is 12.
-                rnd1 = 4 + CInt(BitConverter.ToUInt32(rndBytes, 0) Mod 49999996UI)
+                token = 4 + CInt(BitConverter.ToUInt32(rndBytes, 0) Mod 49999996UI)
 
-                Dim MyHttp4 As New MSXML2.XMLHTTP
+                Dim MyHttp As New MSXML2.XMLHTTP
 
-                MyHttp4.open("POST", "https://www.vendor.example/elvalin/token_generator.php?", False)
-                MyHttp4.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
+                MyHttp.open("POST", "https://www.vendor.example/elvalin/token_generator.php?", False)
+                MyHttp.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
 
                 ' The request is synchronous, so the token is sent before the browser opens; the
-                ' same rnd1 goes into the profile link as tkn.
-                MyHttp4.send("typ=profile_token" & "&username=" & elibuser & "&password=" & elibHash & "&token=" & rnd1)
+                ' same token goes into the profile link as tkn.
+                MyHttp.send("typ=profile_token" & "&username=" & elibuser & "&password=" & elibHash & "&token=" & token)
 
-                System.Diagnostics.Process.Start("https://www.vendor.example/elvalin/profile.php?pun=" & ElibPal & "&uid=" & elibuser & "&tkn=" & rnd1)
+                System.Diagnostics.Process.Start("https://www.vendor.example/elvalin/profile.php?pun=" & ElibPal & "&uid=" & elibuser & "&tkn=" & token)
 
             Else
                 MsgBox("Select a CryptoPal to view their Profile.", MsgBoxStyle.Information, "Select CryptoPal")

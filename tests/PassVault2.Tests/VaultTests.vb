@@ -196,7 +196,7 @@ Public Class VaultTests
         ' A damaged local file is refused, and the others still open, by mouse and by key
         IO.File.WriteAllText(IO.Path.Combine(Module1.strDirectory, "Data", "1.dfy"), """damaged""")
         Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0), key As New KeyEventArgs(Keys.Down)
-        For Each handler As String In {"cmbusernames_MouseUp", "cmbUsernames_KeyUp"}
+        For Each handler As String In {"cmbusernames_MouseUp", "cmbusernames_KeyUp"}
             Dim args As EventArgs = If(handler.EndsWith("MouseUp"), CType(mouse, EventArgs), key)
             Main.txtUser.Text = ""
             Using d As New Dialogs()
