@@ -31,8 +31,8 @@ Partial Public Class Form1
 
         UnlockDefy = 4
         GBLintIndex = cmbusernames.SelectedIndex.ToString()
-        Dim musr As New Form13
-        musr.Show()
+        Dim Unlock As New Form13
+        Unlock.Show()
 
     End Sub
     Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
@@ -287,9 +287,9 @@ System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar.ButtonClick
     Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
         IdleTime = 0
 
-        Dim newCrypto As New Form5
-        newCrypto.Show()
-        newCrypto = Nothing
+        Dim changeKey As New Form5
+        changeKey.Show()
+        changeKey = Nothing
     End Sub
 
     Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

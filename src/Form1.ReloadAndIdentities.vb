@@ -214,8 +214,8 @@ Partial Public Class Form1
         UnlockDefy = 0
         GBLintIndex = cmbusernames.SelectedIndex.ToString
 
-        Dim frminst As New Form13
-        frminst.Show()
+        Dim Unlock As New Form13
+        Unlock.Show()
 
     End Sub
 

@@ -25,7 +25,7 @@ Public Class Form5
 
                     prgBar.Visible = True
 
-                    'get new elib hash
+                    'get new sk hash
 
                     Dim i As Integer
                     Dim k As Integer
@@ -35,15 +35,15 @@ Public Class Form5
                     Dim hashValue As SHA512Managed
                     hashValue = New SHA512Managed()
                     hash = hashValue.ComputeHash(inputBytes)
-                    Dim elibhashnew As String
-                    elibhashnew = ""
+                    Dim newSkHash As String
+                    newSkHash = ""
                     prgBar.PerformStep()
 
                     For i = LBound(hash) To UBound(hash)
-                        elibhashnew = elibhashnew & Microsoft.VisualBasic.Right("0" & Hex(hash(i)), 2)
+                        newSkHash = newSkHash & Microsoft.VisualBasic.Right("0" & Hex(hash(i)), 2)
                     Next
 
-                    'end get new elib hash
+                    'end get new sk hash
 
                     Dim hashValue256 As SHA256Managed
                     hashValue256 = New SHA256Managed()
@@ -67,7 +67,7 @@ Public Class Form5
                     Const strUrl = "https://vault.example/service.php?"
                     objHTTP.open("POST", strUrl, False)
                     objHTTP.setRequestHeader("Content-Type", "application/x-www-form-urlencoded")
-                    objHTTP.send("act=change_sk&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&nskey=" & newSKEY & "&nhash=" & elibhashnew)
+                    objHTTP.send("act=change_sk&usr=" & elibuser & "&pw=" & elibHash & "&skey=" & SKEY & "&nskey=" & newSKEY & "&nhash=" & newSkHash)
                     Dim reply As String
                     reply = objHTTP.responseText
                     Dim stringReader As New StringReader(reply)
